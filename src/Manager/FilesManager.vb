@@ -1,6 +1,6 @@
 Imports System.IO
 
-Imports ICSharpCode.SharpZipLib.Checksums
+Imports ICSharpCode.SharpZipLib.Checksum
 Imports ICSharpCode.SharpZipLib.Zip
 Imports ICSharpCode.SharpZipLib.Core
 
@@ -1255,7 +1255,7 @@ Public Class FilesManager
                     Do While fileStream.Position < fileStream.Length
                         sizebuffer = fileStream.Read(readBuffer, 0, readBuffer.Length)
                         Z_out.Write(readBuffer, 0, sizebuffer)
-                        Crc.Update(readBuffer, 0, sizebuffer)
+                        Crc.Update(New ArraySegment(Of Byte)(readBuffer, 0, sizebuffer))
                     Loop
                     entry.Crc = Crc.Value
                     entry.DateTime = System.IO.File.GetCreationTime(File)

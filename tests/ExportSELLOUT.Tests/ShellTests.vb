@@ -1,0 +1,133 @@
+''' <summary>
+''' The dialog, settings, format checks, logging, timing report and key computation.
+''' </summary>
+Public Class ShellTests
+
+    ''' <summary>
+    ''' Once the message loop is idle, checks the open dialog while it is shown, then clicks its
+    ''' named button.
+    ''' </summary>
+    Friend Shared Function MostraECliccaDopo(nomeBottone As String, mostra As Func(Of Boolean), ByRef visto As Form, Optional ispeziona As Action(Of Form) = Nothing) As Boolean
+        Dim trovato As Form = Nothing
+        Dim handler As EventHandler = Sub(s, e)
+                                          If Application.OpenForms.Count = 0 OrElse trovato IsNot Nothing Then Return
+                                          trovato = Application.OpenForms(0)
+                                          If ispeziona IsNot Nothing Then ispeziona(trovato)
+                                          CType(trovato.Controls.Find(nomeBottone, True)(0), Button).PerformClick()
+                                      End Sub
+        AddHandler Application.Idle, handler
+        Try
+            Dim esito As Boolean = mostra()
+            visto = trovato
+            Return esito
+        Finally
+            RemoveHandler Application.Idle, handler
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub MessageBox_SiNo_ShowsTitleMessageAndButtons_NoReturnsFalse()
+        Dim f As Form = Nothing
+        Dim fuori As New List(Of String)
+        Dim esito = MostraECliccaDopo("btnNo", Function() frmMsgBox.MostraMessaggio("Procedere?", frmMsgBox.tipoFinestra.SiNo, frmMsgBox.defaultposition.No, "Titolo"), f,
+                                      Sub(dlg)
+                                          ' Both buttons lie inside the shown dialog, below the middle of the message's panel.
+                                          Dim pannello = dlg.Controls.Find("lblMsg", True)(0).Parent.Parent
+                                          For Each n In {"btnSi", "btnNo"}
+                                              Dim b = dlg.Controls.Find(n, True)(0)
+                                              Dim r = dlg.RectangleToClient(b.RectangleToScreen(b.ClientRectangle))
+                                              If Not (b.Visible AndAlso dlg.ClientRectangle.Contains(r) AndAlso r.Top > pannello.Top + pannello.Height \ 2) Then fuori.Add(n & " " & r.ToString & " in " & dlg.ClientRectangle.ToString)
+                                          Next
+                                      End Sub)
+        Assert.False(esito)
+        Assert.Empty(fuori)
+        Assert.Equal("Titolo", f.Text)
+        Assert.Equal("Procedere?", f.Controls.Find("lblMsg", True)(0).Text)
+        Assert.False(f.Controls.Find("btnOK", True)(0).Visible)
+        Assert.Equal(DockStyle.Top, f.Controls.Find("lblMsg", True)(0).Parent.Parent.Dock)
+        Assert.Equal(DockStyle.Bottom, f.Controls.Find("btnNo", True)(0).Parent.Parent.Dock)
+    End Sub
+
+    <Fact>
+    Public Sub MessageBox_Ok_ReturnsTrueAndKeepsDesignerTitle()
+        Dim f As Form = Nothing
+        Assert.True(MostraECliccaDopo("btnOK", Function() frmMsgBox.MostraMessaggio("Fatto"), f))
+        Assert.Equal("Messaggio", f.Text)
+        Assert.False(f.Controls.Find("btnSi", True)(0).Visible)
+    End Sub
+
+    <Fact>
+    Public Sub Settings_LoadShippedFile_AndSetterPersistsKey()
+        CFGManager.caricaImpostazioni()
+        Assert.Equal("SERVER", CFGManager.Modalita)
+        Assert.Equal("SO_", CFGManager.SyncBenFTPPrefisso)
+        ' A key the file lacks takes the code's default.
+        Assert.Equal("/OUT/", CFGManager.SyncBenFTP_PRIRIMEXFolder)
+        Dim file = Path.Combine(Application.StartupPath, "ConfigurationFiles", "Generale.xml")
+        Dim prima = IO.File.ReadAllText(file)
+        Try
+            CFGManager.SyncBenFTPFolder = "/Nuova/"
+            Dim doc As New Xml.XmlDocument
+            doc.Load(file)
+            Assert.Equal("/Nuova/", doc.SelectSingleNode("configuration/appSettings/add[@key='SyncBenFTPFolder']/@value").Value)
+            CFGManager.caricaImpostazioni()
+            Assert.Equal("/Nuova/", CFGManager.SyncBenFTPFolder)
+        Finally
+            IO.File.WriteAllText(file, prima)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FormatChecks_AcceptValidAndRejectInvalid()
+        Assert.Empty(ValidaFormato.CheckPIVA("12345678903"))
+        Assert.Single(ValidaFormato.CheckPIVA("12345678901"))
+        Assert.Single(ValidaFormato.CheckPIVA("1234567890A"))
+        Assert.Empty(ValidaFormato.CheckCodiceFiscale("RSSMRA80A01H501U"))
+        Assert.Single(ValidaFormato.CheckCodiceFiscale("RSSMRA80A01H501X"))
+        Assert.Single(ValidaFormato.CheckCodiceFiscale("RSSMRA"))
+        Dim v As New ValidaFormato
+        Assert.True(v.CheckEmailAddress("mario.rossi@example.it"))
+        Assert.False(v.CheckEmailAddress("mario@"))
+        Assert.Empty(v.CheckCAP("00184"))
+        Assert.Single(v.CheckCAP("0018A"))
+        Assert.Empty(v.CheckNrTelefonico("06-1234(5)"))
+        Assert.Single(v.CheckNrTelefonico("+39 06"))
+    End Sub
+
+    <Fact>
+    Public Sub Logging_WritesSystemAndUserFiles()
+        Dim marca = Guid.NewGuid.ToString
+        MyLog.SystemError("Test", "sys " & marca, New Exception("dettaglio"))
+        MyLog.UserInfo("Test", "usr " & marca)
+        Dim sys = LeggiCondiviso(Path.Combine("Logs", "System.log"))
+        Dim usr = LeggiCondiviso(Path.Combine("Logs", "User.log"))
+        Assert.Contains("sys " & marca, sys)
+        Assert.Contains("dettaglio", sys)
+        Assert.Contains("usr " & marca, usr)
+        Assert.DoesNotContain("usr " & marca, sys)
+    End Sub
+
+    Private Shared Function LeggiCondiviso(file As String) As String
+        Using fs As New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite), sr As New StreamReader(fs)
+            Return sr.ReadToEnd
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub TimingReport_WritesPaddedDurations()
+        Dim file = Path.GetTempFileName
+        Dim tm As New TimeManager(file)
+        tm.add(#10:00:00 AM#, #10:00:05 AM#, "Load")
+        tm.add(#10:00:00 AM#, #10:01:00 AM#, "Export")
+        tm.toFile()
+        Assert.Equal("Load".PadRight(40) & " --> 00:00:05" & vbCrLf & vbCrLf & "Export".PadRight(40) & " --> 00:01:00" & vbCrLf & vbCrLf, IO.File.ReadAllText(file))
+    End Sub
+
+    <Fact>
+    Public Sub KeyGenerator_RoundsTheFormula()
+        Dim kg As New KeyGenerator
+        Assert.Equal(142L, kg.GenerateKey(4))
+        Assert.Equal(1 + 53 + 28L, kg.GenerateKey(1))
+    End Sub
+
+End Class
