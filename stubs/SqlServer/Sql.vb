@@ -123,6 +123,8 @@ Friend Module Traduttore
 
     Private Function TraduciCodice(s As String) As String
         s = reDbo.Replace(s, "")
+        ' Statements that LINQ to SQL separates by a blank line only.
+        s = Regex.Replace(s, "(\r?\n[ \t]*){2,}(?=(SELECT|INSERT|UPDATE|DELETE)\b)", ";" & vbLf, RegexOptions.IgnoreCase)
         s = Regex.Replace(s, "\bISNULL\s*\(", "IFNULL(", RegexOptions.IgnoreCase)
         s = Regex.Replace(s, "\bSCOPE_IDENTITY\s*\(\s*\)", "last_insert_rowid()", RegexOptions.IgnoreCase)
         Return reConvert.Replace(s, "CONVERT('$1',")

@@ -3,46 +3,24 @@
 ''' </summary>
 Public Class ShellTests
 
-    ''' <summary>
-    ''' Once the message loop is idle, checks the open dialog while it is shown, then clicks its
-    ''' named button.
-    ''' </summary>
-    Friend Shared Function MostraECliccaDopo(nomeBottone As String, mostra As Func(Of Boolean), ByRef visto As Form, Optional ispeziona As Action(Of Form) = Nothing) As Boolean
-        Dim trovato As Form = Nothing
-        Dim handler As EventHandler = Sub(s, e)
-                                          If Application.OpenForms.Count = 0 OrElse trovato IsNot Nothing Then Return
-                                          trovato = Application.OpenForms(0)
-                                          If ispeziona IsNot Nothing Then ispeziona(trovato)
-                                          CType(trovato.Controls.Find(nomeBottone, True)(0), Button).PerformClick()
-                                      End Sub
-        AddHandler Application.Idle, handler
-        Try
-            Dim esito As Boolean = mostra()
-            visto = trovato
-            Return esito
-        Finally
-            RemoveHandler Application.Idle, handler
-        End Try
-    End Function
-
     <Fact>
     Public Sub MessageBox_SiNo_ShowsTitleMessageAndButtons_NoReturnsFalse()
-        Dim f As Form = Nothing
+        Dim esito As Boolean = True
         Dim fuori As New List(Of String)
-        Dim esito = MostraECliccaDopo("btnNo", Function() frmMsgBox.MostraMessaggio("Procedere?", frmMsgBox.tipoFinestra.SiNo, frmMsgBox.defaultposition.No, "Titolo"), f,
-                                      Sub(dlg)
-                                          ' Both buttons lie inside the shown dialog, below the middle of the message's panel.
-                                          Dim pannello = dlg.Controls.Find("lblMsg", True)(0).Parent.Parent
-                                          For Each n In {"btnSi", "btnNo"}
-                                              Dim b = dlg.Controls.Find(n, True)(0)
-                                              Dim r = dlg.RectangleToClient(b.RectangleToScreen(b.ClientRectangle))
-                                              If Not (b.Visible AndAlso dlg.ClientRectangle.Contains(r) AndAlso r.Top > pannello.Top + pannello.Height \ 2) Then fuori.Add(n & " " & r.ToString & " in " & dlg.ClientRectangle.ToString)
-                                          Next
-                                      End Sub)
+        Dim f = ConDialoghi(Sub() esito = frmMsgBox.MostraMessaggio("Procedere?", frmMsgBox.tipoFinestra.SiNo, frmMsgBox.defaultposition.No, "Titolo"), "btnNo",
+                            Sub(dlg)
+                                ' Both buttons lie inside the shown dialog, below the middle of the message's panel.
+                                Dim pannello = dlg.Controls.Find("lblMsg", True)(0).Parent.Parent
+                                For Each n In {"btnSi", "btnNo"}
+                                    Dim b = dlg.Controls.Find(n, True)(0)
+                                    Dim r = dlg.RectangleToClient(b.RectangleToScreen(b.ClientRectangle))
+                                    If Not (b.Visible AndAlso dlg.ClientRectangle.Contains(r) AndAlso r.Top > pannello.Top + pannello.Height \ 2) Then fuori.Add(n & " " & r.ToString & " in " & dlg.ClientRectangle.ToString)
+                                Next
+                            End Sub).Single
         Assert.False(esito)
         Assert.Empty(fuori)
         Assert.Equal("Titolo", f.Text)
-        Assert.Equal("Procedere?", f.Controls.Find("lblMsg", True)(0).Text)
+        Assert.Equal("Procedere?", Messaggio(f))
         Assert.False(f.Controls.Find("btnOK", True)(0).Visible)
         Assert.Equal(DockStyle.Top, f.Controls.Find("lblMsg", True)(0).Parent.Parent.Dock)
         Assert.Equal(DockStyle.Bottom, f.Controls.Find("btnNo", True)(0).Parent.Parent.Dock)
@@ -50,8 +28,9 @@ Public Class ShellTests
 
     <Fact>
     Public Sub MessageBox_Ok_ReturnsTrueAndKeepsDesignerTitle()
-        Dim f As Form = Nothing
-        Assert.True(MostraECliccaDopo("btnOK", Function() frmMsgBox.MostraMessaggio("Fatto"), f))
+        Dim esito As Boolean = False
+        Dim f = ConDialoghi(Sub() esito = frmMsgBox.MostraMessaggio("Fatto")).Single
+        Assert.True(esito)
         Assert.Equal("Messaggio", f.Text)
         Assert.False(f.Controls.Find("btnSi", True)(0).Visible)
     End Sub
