@@ -1330,7 +1330,7 @@ Public Class FilesManager
 
                         If IO.Directory.Exists(tmpIN) Then IO.Directory.Delete(tmpIN, True)
                     Else
-                        If IO.Path.GetFileName(MyGile) = "Options.xml" Then PossoEseguire = False
+                        If IO.Path.GetFileName(MyFile.Filename) = "Options.xml" Then PossoEseguire = False
                     End If
                 Next
 
