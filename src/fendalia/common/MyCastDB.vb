@@ -1,8 +1,8 @@
 Imports System.Data.Common
 Namespace fendalia.common
 ''' <summary>
-''' Builds commands and parameters for the configured database type, so that the managers write
-''' their SQL once whatever the provider.
+''' Builds the managers' commands and parameters for the database type; SQL Server is the only
+''' one.
 ''' </summary>
 Public Class MyCastDB
 
@@ -24,34 +24,19 @@ Public Class MyCastDB
     Public Shared Property TipoDB As tipiDB = tipiDB.SqlServer2005
 
     Public Shared Function NuovoCommand(Optional ByVal Testo As String = "") As DbCommand
-        If TipoDB = tipiDB.SqlServer2005 Then
-            Return New System.Data.SqlClient.SqlCommand(Testo)
-        End If
-        Return New System.Data.OleDb.OleDbCommand(Testo)
+        Return New System.Data.SqlClient.SqlCommand(Testo)
     End Function
 
     Public Shared Function NuovoParametro(ByVal Nome As String, ByVal Tipo As tipiDati, ByVal Dimensione As Integer) As DbParameter
-        If TipoDB = tipiDB.SqlServer2005 Then
-            Select Case Tipo
-                Case tipiDati.Intero
-                    Return New System.Data.SqlClient.SqlParameter(Nome, SqlDbType.Int)
-                Case tipiDati.Decimale
-                    Return New System.Data.SqlClient.SqlParameter(Nome, SqlDbType.Decimal)
-                Case tipiDati.Data
-                    Return New System.Data.SqlClient.SqlParameter(Nome, SqlDbType.DateTime)
-                Case Else
-                    Return New System.Data.SqlClient.SqlParameter(Nome, SqlDbType.NVarChar, Dimensione)
-            End Select
-        End If
         Select Case Tipo
             Case tipiDati.Intero
-                Return New System.Data.OleDb.OleDbParameter(Nome, System.Data.OleDb.OleDbType.Integer)
+                Return New System.Data.SqlClient.SqlParameter(Nome, SqlDbType.Int)
             Case tipiDati.Decimale
-                Return New System.Data.OleDb.OleDbParameter(Nome, System.Data.OleDb.OleDbType.Decimal)
+                Return New System.Data.SqlClient.SqlParameter(Nome, SqlDbType.Decimal)
             Case tipiDati.Data
-                Return New System.Data.OleDb.OleDbParameter(Nome, System.Data.OleDb.OleDbType.Date)
+                Return New System.Data.SqlClient.SqlParameter(Nome, SqlDbType.DateTime)
             Case Else
-                Return New System.Data.OleDb.OleDbParameter(Nome, System.Data.OleDb.OleDbType.VarWChar, Dimensione)
+                Return New System.Data.SqlClient.SqlParameter(Nome, SqlDbType.NVarChar, Dimensione)
         End Select
     End Function
 
