@@ -386,7 +386,6 @@ Friend Class Sessione
 
     Private Sub ScriviRisultato(rd As SqliteDataReader, usate As List(Of FunzioneTabella), r As Risposta, token As Byte)
         Dim righe As New List(Of Object())
-        Dim dichiarati(rd.FieldCount - 1) As String
         While rd.Read()
             Dim riga(rd.FieldCount - 1) As Object
             rd.GetValues(riga)
