@@ -26,6 +26,16 @@ Friend Module Ambiente
     End Property
 
     ''' <summary>
+    ''' An empty folder of the FTP server, by its name under the server's root.
+    ''' </summary>
+    Friend Function CartellaFtp(nome As String) As String
+        Dim d = Path.Combine(FtpRoot, nome)
+        If Directory.Exists(d) Then Directory.Delete(d, True)
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
+
+    ''' <summary>
     ''' Points the program's classes at the stand-in, as Module1.Main does, and loads the shipped
     ''' settings.
     ''' </summary>

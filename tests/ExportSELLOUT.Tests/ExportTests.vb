@@ -19,7 +19,8 @@ Public Class ExportTests
         CFGManager.SyncBenFTPPrefisso = "SO_"
         CFGManager.SyncBenByToolPath = mTool
         CFGManager.SyncBenFTPPath = "127.0.0.1:2121"
-        CFGManager.SyncBenFTPFolder = "/In/"
+        ' Not /In/: MONO_IOMAP matches names case-insensitively, and FilesTests uses /IN/.
+        CFGManager.SyncBenFTPFolder = "/SellOut/"
         CFGManager.SyncBenFTPUser = "NEG01"
         CFGManager.SyncBenFTPPsw = "segreta"
     End Sub
@@ -97,9 +98,7 @@ Public Class ExportTests
     <Fact>
     Public Sub ByFtp_UploadsEachFileToTheFolder_ThenStamps()
         CFGManager.SyncBenByTool = False
-        Dim cartella = Path.Combine(FtpRoot, "In")
-        If Directory.Exists(cartella) Then Directory.Delete(cartella, True)
-        Directory.CreateDirectory(cartella)
+        Dim cartella = CartellaFtp("SellOut")
         Assert.Empty(Esegui())
         Assert.Equal("NEG02", Documento(cartella, "NEG02").DocumentElement.GetAttribute("Negozio"))
         Assert.Single(Directory.GetFiles(cartella, "SO_NEG01_*.xml"))

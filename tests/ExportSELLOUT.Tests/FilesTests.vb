@@ -42,13 +42,6 @@ Public Class FilesTests
         End Using
     End Function
 
-    Private Shared Function CartellaFtp(nome As String) As String
-        Dim d = Path.Combine(FtpRoot, nome)
-        If Directory.Exists(d) Then Directory.Delete(d, True)
-        Directory.CreateDirectory(d)
-        Return d
-    End Function
-
     Private Function Lavoro(ParamArray parti() As String) As String
         Return Path.Combine({Application.StartupPath, "WorkingDir"}.Concat(parti).ToArray)
     End Function
