@@ -71,6 +71,8 @@ Friend Class Catalogo
 
     Private Shared Function TraduciDdl(batch As String) As String
         Dim s As String = Traduttore.Traduci(batch)
+        ' A datetime default is stored in the same text form as every other date.
+        s = Regex.Replace(s, "(\bdatetime\b[^,\n]*?\bDEFAULT\s*\(\s*)'([^']*)'", Function(m) m.Groups(1).Value & "'" & TipoColonna.TestoData(TipoColonna.LeggiData(m.Groups(2).Value)) & "'", RegexOptions.IgnoreCase)
         s = Regex.Replace(s, "\bint\s+IDENTITY\s*\(\s*\d+\s*,\s*\d+\s*\)\s+NOT\s+NULL\s+PRIMARY\s+KEY", "INTEGER PRIMARY KEY AUTOINCREMENT", RegexOptions.IgnoreCase)
         Return Regex.Replace(s, "\b(NON)?CLUSTERED\b", "", RegexOptions.IgnoreCase)
     End Function

@@ -81,7 +81,7 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
-    Public Sub InventoryContext_QueriesEachTableAndSubmitsAnInsert()
+    Public Sub InventoryContext_QueriesEachTableAndSubmitsAnInsertAndAnUpdate()
         CaricaScenario()
         Using dc As New InventariDataContext(ConnectionString)
             Assert.Equal("Stazione", dc.DBNegozio.Single(Function(n) n.IDNegozio = "NEG02").Descrizione)
@@ -93,11 +93,15 @@ Public Class DatabaseTests
             dc.DBMovimentiInventario.InsertOnSubmit(riga)
             dc.SubmitChanges()
             Assert.True(riga.IDMovInv > 0)
+            ' A row whose DataIns took the schema's default: the update checks every column it read.
+            dc.DBGiacenza.Single(Function(g) g.IDNegozio = "NEG01" AndAlso g.IDArticolo = "A1S").GiacenzaTotale = 7
+            dc.SubmitChanges()
         End Using
         Using dc As New InventariDataContext(ConnectionString)
             Dim letta = dc.DBMovimentiInventario.OrderByDescending(Function(m) m.IDMovInv).First
             Assert.Equal(3, letta.Quantita.Value)
             Assert.True(letta.chkQtaOK)
+            Assert.Equal(7D, dc.DBGiacenza.Single(Function(g) g.IDNegozio = "NEG01" AndAlso g.IDArticolo = "A1S").GiacenzaTotale)
         End Using
     End Sub
 
