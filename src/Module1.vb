@@ -106,7 +106,7 @@ Module Module1
                                 End Try
                                 Application.DoEvents()
                             End While
-                            If tentativi > 5 Then
+                            If Not IO.File.Exists(dest) Then
                                 Throw New Exception("ATTENZIONE!, il file dalla cartella temporanea non è stato spostato")
                             End If
                         Catch ex As Exception

@@ -38,6 +38,7 @@ Public Class frmMsgBox
         End If
         f.CenterToParent()
         f.ShowDialog()
+        f.Dispose()
         Return f.ret
 
     End Function

@@ -1363,8 +1363,7 @@ Public Class CFGManager
         End Get
         Set(ByVal Value As Boolean)
             Dim lXMLFileConfig As New XMLFileConfig(Application.StartupPath & "\ConfigurationFiles\Generale.xml")
-            ' caricaImpostazioni loads this key into TempiEsecuzione, so a value saved here shows
-            ' through that property after the next load.
+            ' caricaImpostazioni loads this key into both TempiDiEsecuzione and TempiEsecuzione.
             lXMLFileConfig.SetSetting("TempiDiEsecuzione", Value)
             mTempiDiEsecuzione = Value
             lXMLFileConfig = Nothing
@@ -3136,6 +3135,7 @@ Public Class CFGManager
         ' TempiEsecuzione is filled from key TempiDiEsecuzione. That is the key the
         ' TempiDiEsecuzione setter writes; the TempiEsecuzione setter itself saves nothing.
         mTempiEsecuzione = lXMLFileConfig.GetSettingDefault("TempiDiEsecuzione", "False")
+        mTempiDiEsecuzione = lXMLFileConfig.GetSettingDefault("TempiDiEsecuzione", "False")
         mChiediPrezzoBloccoClient = lXMLFileConfig.GetSettingDefault("ChiediPrezzoBloccoClient", "False")
         mSogliaPrezzoBloccoClient = lXMLFileConfig.GetSettingDefault("SogliaPrezzoBloccoClient", "0")
         mTimeoutConnessioneCassa = lXMLFileConfig.GetSettingDefault("TimeoutConnessioneCassa", "3000")
@@ -3159,6 +3159,7 @@ Public Class CFGManager
         mRptCostoVenduto = lXMLFileConfig.GetSettingDefault("RptCostoVenduto", "False")
         ' Key RptCmdTimeoutMs feeds RptTimeoutComandoSql; its default is 300.
         mRptTimeoutComandoSql = lXMLFileConfig.GetSettingDefault("RptCmdTimeoutMs", "300")
+        mNuovoArticoloDaScontrino = lXMLFileConfig.GetSettingDefault("NuovoArticoloDaScontrino", "False")
         mGiorniDiSincronizzazione = lXMLFileConfig.GetSettingDefault("GiorniDiSincronizzazione", "30")
         mBeepSuInserimentoArticoliInScontrino = lXMLFileConfig.GetSettingDefault("BeepSuInserimentoArticoliInScontrino", "False")
         mBeepSuRichiestaPrezzo = lXMLFileConfig.GetSettingDefault("BeepSuRichiestaPrezzo", "True")
@@ -3201,6 +3202,7 @@ Public Class CFGManager
         mForzaStagioneArticoliInCreaPLeOrdini = lXMLFileConfig.GetSettingDefault("ForzaStagioneArticoliInCreaPLeOrdini", "False")
         mForzaEsistenzaArticoliInCreaPLeOrdini = lXMLFileConfig.GetSettingDefault("ForzaEsistenzaArticoliInCreaPLeOrdini", "False")
         mQtaDefaultInCreaPLeOrdini = lXMLFileConfig.GetSettingDefault("QtaDefaultInCreaPLeOrdini", "0")
+        mColoreDefaultInCreaPLeOrdini = lXMLFileConfig.GetSettingDefault("ColoreDefaultInCreaPLeOrdini", "")
         mScontaPL = lXMLFileConfig.GetSettingDefault("ScontaPL", "False")
         ' RichiediBarcode and IDArticoloDaBarcode were read above as well; these later reads win.
         mRichiediBarcode = lXMLFileConfig.GetSettingDefault("RichiediBarcode", "True")
@@ -3224,10 +3226,7 @@ Public Class CFGManager
         mAbilitaStatisticheScontrino = lXMLFileConfig.GetSettingDefault("AbilitaStatisticheScontrino", "False")
         mOPOSNomeStampante = lXMLFileConfig.GetSettingDefault("OPOSNomeStampante", "- NESSUNA -")
         mVisualizzaPunti = lXMLFileConfig.GetSettingDefault("VisualizzaPunti", "False")
-        ' CInt rounds the stored value to a whole number before it reaches the Decimal field,
-        ' using round-half-to-even. A stored 2.5 loads as 2, 3.5 as 4 and 1.2 as 1, even though
-        ' the setter saves the full Decimal.
-        mEuroPerPunto = CInt(lXMLFileConfig.GetSettingDefault("EuroPerPunto", "0"))
+        mEuroPerPunto = CDec(lXMLFileConfig.GetSettingDefault("EuroPerPunto", "0"))
         mChiediStagioneArticoli = lXMLFileConfig.GetSettingDefault("ChiediStagioneArticoli", "False")
         mStampaDirettamenteEtichette = lXMLFileConfig.GetSettingDefault("StampaDirettamenteEtichette", "False")
         mStampanteEtichette = lXMLFileConfig.GetSettingDefault("StampanteEtichette", "NESSUNA")
@@ -3241,10 +3240,8 @@ Public Class CFGManager
         mSyncBenFTPPsw = lXMLFileConfig.GetSettingDefault("SyncBenFTPPsw", "")
         mSyncBenFTPPrefisso = lXMLFileConfig.GetSettingDefault("SyncBenFTPPrefisso", "")
         mMinLenBSBen = lXMLFileConfig.GetSettingDefault("MinLenBSBen", "10")
-        ' The default uses a comma as decimal separator. When the text is converted to Decimal it
-        ' is read with the current culture: where the comma is the decimal mark this is -0.30, and
-        ' where it is a group separator the same text reads as -30.
-        mScontoBSBen = lXMLFileConfig.GetSettingDefault("ScontoBSBen", "-0,30")
+        ' The default is written in the current culture, as the setter writes the value.
+        mScontoBSBen = lXMLFileConfig.GetSettingDefault("ScontoBSBen", CStr(-0.30D))
         mMaxAcquistoBSBen = lXMLFileConfig.GetSettingDefault("MaxAcquistoBSBen", "10")
         mPrefissoFCBen = lXMLFileConfig.GetSettingDefault("PrefissoFCBen", "B.")
         mMinLenFCBen = lXMLFileConfig.GetSettingDefault("MinLenFCBen", "10")

@@ -97,7 +97,8 @@ Friend Module Ambiente
 
     ''' <summary>
     ''' Runs azione while every dialog it opens is looked at (ispeziona) and closed with the named
-    ''' button once the message loop is idle; gives the dialogs, closed, in the order shown.
+    ''' button once the message loop is idle; gives the dialogs, closed and disposed, in the order
+    ''' shown.
     ''' </summary>
     Friend Function ConDialoghi(azione As Action, Optional bottone As String = "btnOK", Optional ispeziona As Action(Of Form) = Nothing) As List(Of Form)
         Dim visti As New List(Of Form)

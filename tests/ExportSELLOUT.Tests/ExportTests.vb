@@ -33,7 +33,9 @@ Public Class ExportTests
     ''' Runs the program; gives the messages of the dialogs it showed.
     ''' </summary>
     Private Shared Function Esegui() As List(Of String)
-        Return ConDialoghi(Sub() Module1.Main()).Select(Function(f) Messaggio(f)).ToList
+        Dim messaggi As New List(Of String)
+        ConDialoghi(Sub() Module1.Main(), ispeziona:=Sub(f) messaggi.Add(Messaggio(f)))
+        Return messaggi
     End Function
 
     Private Shared Function SyncBen(negozio As String) As Object

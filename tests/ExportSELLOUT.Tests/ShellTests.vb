@@ -6,9 +6,11 @@ Public Class ShellTests
     <Fact>
     Public Sub MessageBox_SiNo_ShowsTitleMessageAndButtons_NoReturnsFalse()
         Dim esito As Boolean = True
-        Dim fuori As New List(Of String)
-        Dim f = ConDialoghi(Sub() esito = frmMsgBox.MostraMessaggio("Procedere?", frmMsgBox.tipoFinestra.SiNo, frmMsgBox.defaultposition.No, "Titolo"), "btnNo",
+        Dim fuori As New List(Of String), visto As New List(Of Object)
+        Assert.Single(ConDialoghi(Sub() esito = frmMsgBox.MostraMessaggio("Procedere?", frmMsgBox.tipoFinestra.SiNo, frmMsgBox.defaultposition.No, "Titolo"), "btnNo",
                             Sub(dlg)
+                                visto.AddRange({dlg.Text, Messaggio(dlg), dlg.Controls.Find("btnOK", True)(0).Visible,
+                                                dlg.Controls.Find("lblMsg", True)(0).Parent.Parent.Dock, dlg.Controls.Find("btnNo", True)(0).Parent.Parent.Dock})
                                 ' Both buttons lie inside the shown dialog, below the middle of the message's panel.
                                 Dim pannello = dlg.Controls.Find("lblMsg", True)(0).Parent.Parent
                                 For Each n In {"btnSi", "btnNo"}
@@ -16,23 +18,19 @@ Public Class ShellTests
                                     Dim r = dlg.RectangleToClient(b.RectangleToScreen(b.ClientRectangle))
                                     If Not (b.Visible AndAlso dlg.ClientRectangle.Contains(r) AndAlso r.Top > pannello.Top + pannello.Height \ 2) Then fuori.Add(n & " " & r.ToString & " in " & dlg.ClientRectangle.ToString)
                                 Next
-                            End Sub).Single
+                            End Sub))
         Assert.False(esito)
         Assert.Empty(fuori)
-        Assert.Equal("Titolo", f.Text)
-        Assert.Equal("Procedere?", Messaggio(f))
-        Assert.False(f.Controls.Find("btnOK", True)(0).Visible)
-        Assert.Equal(DockStyle.Top, f.Controls.Find("lblMsg", True)(0).Parent.Parent.Dock)
-        Assert.Equal(DockStyle.Bottom, f.Controls.Find("btnNo", True)(0).Parent.Parent.Dock)
+        Assert.Equal(New Object() {"Titolo", "Procedere?", False, DockStyle.Top, DockStyle.Bottom}, visto)
     End Sub
 
     <Fact>
     Public Sub MessageBox_Ok_ReturnsTrueAndKeepsDesignerTitle()
         Dim esito As Boolean = False
-        Dim f = ConDialoghi(Sub() esito = frmMsgBox.MostraMessaggio("Fatto")).Single
+        Dim visto As New List(Of Object)
+        Assert.Single(ConDialoghi(Sub() esito = frmMsgBox.MostraMessaggio("Fatto"), ispeziona:=Sub(dlg) visto.AddRange({dlg.Text, dlg.Controls.Find("btnSi", True)(0).Visible})))
         Assert.True(esito)
-        Assert.Equal("Messaggio", f.Text)
-        Assert.False(f.Controls.Find("btnSi", True)(0).Visible)
+        Assert.Equal(New Object() {"Messaggio", False}, visto)
     End Sub
 
     <Fact>
@@ -51,6 +49,15 @@ Public Class ShellTests
             Assert.Equal("/Nuova/", doc.SelectSingleNode("configuration/appSettings/add[@key='SyncBenFTPFolder']/@value").Value)
             CFGManager.caricaImpostazioni()
             Assert.Equal("/Nuova/", CFGManager.SyncBenFTPFolder)
+            ' Keys that an earlier run saved are loaded as they were saved.
+            Dim salvati As New XMLFileConfig(file)
+            salvati.SetSetting("NuovoArticoloDaScontrino", "True")
+            salvati.SetSetting("ColoreDefaultInCreaPLeOrdini", "010")
+            salvati.SetSetting("EuroPerPunto", CStr(2.5D))
+            CFGManager.caricaImpostazioni()
+            Assert.True(CFGManager.NuovoArticoloDaScontrino)
+            Assert.Equal("010", CFGManager.ColoreDefaultInCreaPLeOrdini)
+            Assert.Equal(2.5D, CFGManager.EuroPerPunto)
         Finally
             IO.File.WriteAllText(file, prima)
         End Try
@@ -64,6 +71,7 @@ Public Class ShellTests
         Assert.Empty(ValidaFormato.CheckCodiceFiscale("RSSMRA80A01H501U"))
         Assert.Single(ValidaFormato.CheckCodiceFiscale("RSSMRA80A01H501X"))
         Assert.Single(ValidaFormato.CheckCodiceFiscale("RSSMRA"))
+        Assert.Single(ValidaFormato.CheckCodiceFiscale("RSSMRA80A01 501U"))
         Dim v As New ValidaFormato
         Assert.True(v.CheckEmailAddress("mario.rossi@example.it"))
         Assert.False(v.CheckEmailAddress("mario@"))

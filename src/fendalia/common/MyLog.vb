@@ -42,9 +42,7 @@ Public Class MyLog
     End Sub
     Public Shared Sub UserDebug(ByVal Chiamante As String, ByVal Messaggio As String, Optional ByVal Eccezione As Exception = Nothing)
         XmlConfigurator.Configure(New FileInfo(UserConfigurationFile))
-        ' Here the logger name is only the caller, without the process id prefix used everywhere
-        ' else.
-        Dim _app As ILog = LogManager.GetLogger(Chiamante)
+        Dim _app As ILog = LogManager.GetLogger(ExportSELLOUT.Manager.CFGManager.IDProcesso & " - " & Chiamante)
         _app.Debug(Messaggio, Eccezione)
     End Sub
     Public Shared Sub UserInfo(ByVal Chiamante As String, ByVal Messaggio As String, Optional ByVal Eccezione As Exception = Nothing)

@@ -54,8 +54,8 @@ Public Class ValidaFormato
         s = 0
         cf = CodiceFiscale.ToCharArray
 
-        ' The first 15 characters must be letters or digits. Any other character gives index -1,
-        ' and the table lookup throws.
+        ' The first 15 characters must be letters or digits; any other character returns a
+        ' message.
         For i = 0 To 14
 
             c = cf(i) 'carattere da controllare alla posizione i
@@ -69,6 +69,10 @@ Public Class ValidaFormato
             End If
 
             x = "ABCDEFGHIJKLMNOPQRSTUVWXYZ".IndexOf(c)
+            If x = -1 Then
+                elencoErrori.Add("Il Codice Fiscale contiene dei caratteri non ammessi:" + vbCrLf + "il Codice Fiscale dovrebbe contenere solo lettere e cifre.")
+                Return elencoErrori
+            End If
 
             ' i is zero-based, so an even i is an odd position when counting from 1.
             If (i Mod 2 = 0) Then ' posizione dispari
@@ -165,8 +169,7 @@ Public Class ValidaFormato
             Return elencoErrori
         End If
 
-        ' Unlike CheckPIVA, this relies on IsNumeric rather than a digit-only pattern.
-        If (IsNumeric(cap) = False) Then
+        If (Regex.IsMatch(cap, "^[0-9]+$") = False) Then
             elencoErrori.Add("Il CAP contiene dei caratteri non ammessi:" + vbCrLf + "il CAP dovrebbe contenere solo cifre.")
         End If
 
