@@ -453,6 +453,8 @@ Public Class FilesManager
                         Do While lstFileAppoggio.GetFiles("*.zip", IO.SearchOption.AllDirectories).Length > 0
                             tmpDst = lstFileAppoggio.GetFiles("*.zip", IO.SearchOption.AllDirectories)
                             For Each singleFile In tmpDst
+                                ' The previous inner zip may have left empty subfolders here.
+                                If IO.Directory.Exists(srcFolder) Then IO.Directory.Delete(srcFolder, True)
                                 estraiZIPfile(singleFile.FullName, srcFolder)
 
                                 srcFiles = lstFileDest.GetFiles("*.*", IO.SearchOption.AllDirectories)
@@ -656,6 +658,8 @@ Public Class FilesManager
                             Do While lstFileAppoggio.GetFiles("*.zip", IO.SearchOption.AllDirectories).Length > 0
                                 tmpDst1 = lstFileAppoggio.GetFiles("*.zip", IO.SearchOption.AllDirectories)
                                 For Each singleFile In tmpDst1
+                                    ' The previous inner zip may have left empty subfolders here.
+                                    If IO.Directory.Exists(srcFolder) Then IO.Directory.Delete(srcFolder, True)
                                     estraiZIPfile(singleFile.FullName, srcFolder)
 
                                     srcLstFiles = lstFileDest.GetFiles("*.*", IO.SearchOption.AllDirectories)
@@ -668,7 +672,7 @@ Public Class FilesManager
                                         Threading.Thread.Sleep(50)
                                     Next
                                     Try
-                                        IO.File.Delete(destPath & "\" & IO.Path.GetFileNameWithoutExtension(singleFile.Name) & IO.Path.GetExtension(singleFile.Name))
+                                        IO.File.Delete(singleFile.FullName)
                                         Threading.Thread.Sleep(50)
                                     Catch ex As Exception
 
@@ -753,7 +757,7 @@ Public Class FilesManager
                 x = FilesManager.TipoFile.Negozio
             ElseIf System.IO.Path.GetFileNameWithoutExtension(NomeFile).ToLower.StartsWith("ordini") Then
                 x = FilesManager.TipoFile.Ordine
-            ElseIf (System.IO.Path.GetFileNameWithoutExtension(NomeFile).Substring(0, 2).ToLower = "pl") Or (System.IO.Path.GetFileNameWithoutExtension(NomeFile).Substring(0, 2).ToLower = "ls") Then
+            ElseIf System.IO.Path.GetFileNameWithoutExtension(NomeFile).ToLower.StartsWith("pl") Or System.IO.Path.GetFileNameWithoutExtension(NomeFile).ToLower.StartsWith("ls") Then
                 x = FilesManager.TipoFile.PackingList
             ElseIf System.IO.Path.GetFileNameWithoutExtension(NomeFile).ToLower = "tabelle" Then
                 x = FilesManager.TipoFile.Tabella
@@ -831,7 +835,6 @@ Public Class FilesManager
         Dim cont As Integer
 
         For Each destFolder As String In destDirs
-            cont = 0
             ' DoEvents lets queued UI messages run in the middle of the loop, so event handlers
             ' can call back into this object while cleanup is in progress.
             Application.DoEvents()
@@ -844,7 +847,7 @@ Public Class FilesManager
                 cont += 1
 
                 'aggiorno la progress bar
-                RaiseEvent OperazioneInCorso(cont, destFolder.Length)
+                RaiseEvent OperazioneInCorso(cont, destDirs.Length)
             End If
         Next
 
@@ -860,9 +863,8 @@ Public Class FilesManager
     ''' <remarks></remarks>
     Private Function valutaSeSpostareIlFile(ByVal NomeFile As String, ByVal Tipo As FilesManager.TipoFile) As Boolean
         ' Each check is exact and case-insensitive, except for packing lists, which match any name
-        ' starting with pl or ls. Only the PackingList case calls Substring, so only there does a
-        ' name shorter than two characters throw. Inventario has no Case, so the function ends
-        ' without a Return and yields False.
+        ' starting with pl or ls. Inventario has no Case, so the function ends without a Return
+        ' and yields False.
         Try
             Select Case Tipo
                 Case TipoFile.Negozio
@@ -876,7 +878,7 @@ Public Class FilesManager
                     End If
                     Return False
                 Case TipoFile.PackingList
-                    If System.IO.Path.GetFileNameWithoutExtension(NomeFile).Substring(0, 2).ToLower = "pl" Or System.IO.Path.GetFileNameWithoutExtension(NomeFile).Substring(0, 2).ToLower = "ls" Then
+                    If System.IO.Path.GetFileNameWithoutExtension(NomeFile).ToLower.StartsWith("pl") Or System.IO.Path.GetFileNameWithoutExtension(NomeFile).ToLower.StartsWith("ls") Then
                     Return True
                     End If
                     Return False
@@ -1328,7 +1330,7 @@ Public Class FilesManager
                         Dim Files As System.IO.FileInfo() = Dir.GetFiles("Options.xml")
                         If Files.Count > 0 Then PossoEseguire = False
 
-                        If IO.Directory.Exists(tmpIN) Then IO.Directory.Delete(tmpIN, True)
+                        If IO.Directory.Exists(tmpIN & "\zip") Then IO.Directory.Delete(tmpIN & "\zip", True)
                     Else
                         If IO.Path.GetFileName(MyFile.Filename) = "Options.xml" Then PossoEseguire = False
                     End If

@@ -36,6 +36,21 @@ Public Class FilesTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Zips the files below cartella under their paths in it.
+    ''' </summary>
+    Private Shared Function ZipCartella(file As String, cartella As String) As String
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        Using z As New ZipOutputStream(IO.File.Create(file))
+            For Each c In Directory.GetFiles(cartella, "*", SearchOption.AllDirectories)
+                z.PutNextEntry(New ZipEntry(c.Substring(cartella.Length + 1).Replace("\", "/")))
+                Dim b = IO.File.ReadAllBytes(c)
+                z.Write(b, 0, b.Length)
+            Next
+        End Using
+        Return file
+    End Function
+
     Private Shared Function Voci(file As String) As String()
         Using z As New ZipFile(file)
             Return z.Cast(Of ZipEntry).Select(Function(e) e.Name).OrderBy(Function(n) n).ToArray
@@ -69,6 +84,17 @@ Public Class FilesTests
         Assert.Equal("Negozi.xml", Path.GetFileName(Manager().getFile(esterno, FilesManager.TipoFile.Negozio).Single))
         Assert.Empty(Manager().getFile(Path.Combine(mSorgente, "Negozi.xml"), FilesManager.TipoFile.Ordine))
         Assert.True(File.Exists(Lavoro("Tabelle", "Tabelle.xml")))
+        ' A zip in a folder of the zip, and inner zips that unpack into folders of their own.
+        Dim pacchi = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N"))
+        Scrivi(Path.Combine(pacchi, "p1", "dentro"), "PL1.txt")
+        Scrivi(Path.Combine(pacchi, "p2", "dentro"), "LS1.txt")
+        ZipCartella(Path.Combine(pacchi, "zip", "cartella", "primo.zip"), Path.Combine(pacchi, "p1"))
+        ZipCartella(Path.Combine(pacchi, "zip", "secondo.zip"), Path.Combine(pacchi, "p2"))
+        Dim annidati = ZipCartella(Path.Combine(pacchi, "annidati.zip"), Path.Combine(pacchi, "zip"))
+        File.Copy(annidati, Path.Combine(mSorgente, "annidati.zip"))
+        Assert.Equal({"LS1.txt", "PL1.txt"}, Manager().getFiles(FilesManager.TipoFile.PackingList).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n))
+        Assert.Empty(Directory.GetFiles(mSorgente))
+        Assert.Equal({"LS1.txt", "PL1.txt"}, Manager().getFile(annidati, FilesManager.TipoFile.PackingList).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n))
     End Sub
 
     <Fact>
@@ -98,7 +124,8 @@ Public Class FilesTests
         ' The server side sends DataSync.zip into /IN/.
         Assert.True(fm.putFTPFiles(New List(Of String) From {Scrivi(mSorgente, "Articoli.xml"), Scrivi(mSorgente, "Giacenze.xml")}, mNegozio, FilesManager.TipoChiamante.Server))
         Assert.Equal({"Articoli.xml", "Giacenze.xml"}, Voci(Path.Combine(inServer, "DataSync.zip")))
-        ' A reduced export is possible until /IN/ holds an Options file.
+        ' A reduced export is possible until /IN/ holds an Options file; other files may follow a zip.
+        Scrivi(inServer, "Note.txt")
         Assert.True(fm.possoEseguireEsportazioneRidotta(mNegozio))
         Scrivi(inServer, "Options.xml")
         Assert.False(fm.possoEseguireEsportazioneRidotta(mNegozio))
