@@ -322,8 +322,8 @@ Namespace Manager
             Dim strModalita As String
             Try
                 ' The cutoff is built as year-month-day hour:minute:second without zero padding,
-                ' so single digits appear as one character. The SERVER branch parses it with style
-                ' 102, and movements up to that second are included.
+                ' so single digits appear as one character. Both branches parse it with style 102,
+                ' and movements up to that second are included.
                 strDate = dtaFinoA.Year & "-" & dtaFinoA.Month & "-" & dtaFinoA.Day & " " & dtaFinoA.Hour & ":" & dtaFinoA.Minute & ":" & dtaFinoA.Second & " "
                 ' Any Modalita other than "SERVER" runs the CLIENT branch of the script.
                 strModalita = IIf(CFGManager.Modalita = "SERVER", "SERVER", "CLIENT")
@@ -386,7 +386,7 @@ Namespace Manager
                         "IF EXISTS (SELECT * FROM tempdb..sysobjects WHERE id=OBJECT_ID('tempdb..#tmp2')) DROP TABLE #tmp2" & vbCrLf & _
                         vbCrLf &
                         "print '*********** Azzero campi della tabella " & strTabellaDest & "'" & vbCrLf &
-                        "UPDATE " & strTabellaDest & " SET PackingList = 0, CaricoBolleServer = 0, ScaricoBolleServer = 0, CaricoScontriniServer = 0, " &
+                        "UPDATE " & strTabellaDest & " SET Ordinato = 0, PackingList = 0, CaricoBolleServer = 0, ScaricoBolleServer = 0, CaricoScontriniServer = 0, " &
                         "ScaricoScontriniServer = 0, CaricoBolleClient = 0, ScaricoBolleClient = 0, CaricoScontriniClient = 0, " &
                         "ScaricoScontriniClient = 0, CaricoRettifica = 0, ScaricoRettifica = 0, GiacenzaTotale = 0 WHERE (IDNegozio LIKE @IDNegozio)" & vbCrLf &
                         vbCrLf &
@@ -472,7 +472,7 @@ Namespace Manager
                         vbTab & "INTO [#tmp4]" & _
                         vbTab & "FROM (SELECT IDNegozio, IDArticolo, TipoMovimento, TipoDocumento, CodiceDocumento, SUM(Quantita * Peso) AS Tot " & _
                         " FROM Movimento " & _
-                        " WHERE (Movimento.IDNegozio LIKE @IDNegozio) and Movimento.data<=Convert(datetime,'" & strDate & "',105) " &
+                        " WHERE (Movimento.IDNegozio LIKE @IDNegozio) and Movimento.data<=Convert(datetime,'" & strDate & "',102) " &
                         " GROUP BY IDNegozio, TipoDocumento, IDArticolo, TipoMovimento, CodiceDocumento) AS Movimenti" & _
                         " LEFT OUTER JOIN (SELECT     IDNegozioDestinazione, 'Bolla' AS TipoDocumento, IDTrasferimentoTServer AS CodiceDocumento, 'SERVER' AS Origine " & _
                         " FROM TrasferimentoT AS TrasferimentoT_1 WHERE (SyncCS <> 'ELI') AND (SyncCS <> 'SERELI') AND (SyncCS <> 'CAN') AND (IDNegozioDestinazione <> '')) AS BolleDestinatario ON " & _
@@ -551,9 +551,10 @@ Namespace Manager
                                 "WHERE (IDNegozio LIKE '" & Replace(Negozio, "'", "''") & "') GROUP BY IDNegozio, IDArticolo) AS TotMov  ON TotMov.IDNegozio = Giac.IDNegozio AND " & _
                                 "TotMov.IDArticolo = Giac.IDArticolo AND TotMov.Tot <> Giac.GiacTot"
                 Else
-                    ' On a client only the four Client fields are summed, and they are compared
-                    ' against the whole movement total of the article.
-                    Strquery = "SELECT COUNT(*) AS Num FROM (SELECT IDNegozio, IDArticolo, SUM(CaricoBolleClient + ScaricoBolleClient + CaricoScontriniClient + ScaricoScontriniClient) AS GiacTot FROM Giacenza " & _
+                    ' A client's movements include those of server origin, so every field is
+                    ' summed here as well.
+                    Strquery = "SELECT COUNT(*) AS Num FROM (SELECT IDNegozio, IDArticolo, SUM([PackingList] + [CaricoBolleServer] + [ScaricoBolleServer] " & _
+                                "+ [CaricoScontriniServer] + [ScaricoScontriniServer] + [CaricoBolleClient] + [ScaricoBolleClient] + [CaricoScontriniClient] + [ScaricoScontriniClient] + [CaricoRettifica] + [ScaricoRettifica]) AS GiacTot FROM Giacenza " & _
                                 "WHERE (IDNegozio LIKE '" & Replace(Negozio, "'", "''") & "') GROUP BY IDNegozio, IDArticolo) AS Giac " & _
                                 "INNER JOIN (SELECT IDNegozio, IDArticolo, SUM(Quantita * Peso) AS Tot FROM Movimento " & _
                                 "WHERE (IDNegozio LIKE '" & Replace(Negozio, "'", "''") & "') GROUP BY IDNegozio, IDArticolo) AS TotMov  ON TotMov.IDNegozio = Giac.IDNegozio AND " & _
@@ -567,7 +568,7 @@ Namespace Manager
                 If CType(ServerConnection.ExecuteScalar(Strquery), Integer) <= 0 Then Return True Else Return False
 
             Catch ex As Exception
-                Return True
+                Throw New Exception("Errore in verifica Giacenze: " & ex.Message, ex)
             End Try
         End Function
     End Class

@@ -25,6 +25,9 @@ Public Class DatabaseTests
         Dim uno = dm.leggi("TEST", "A").Single
         Assert.Equal("Alfa", uno.Descrizione)
         Assert.True(uno.ID > 0)
+        ' Without a sequence an existing code keeps its own.
+        dm.nuovo(New DesvarManager.DesVar("TEST", "A", "Alfa due"))
+        Assert.Equal({2, 5}, dm.leggi("TEST").Select(Function(d) d.Sequenza))
         dm.cancellaChiave("TEST")
         Assert.Empty(dm.leggi("TEST"))
     End Sub
@@ -56,10 +59,27 @@ Public Class DatabaseTests
         Movimento(901, "GT", "GT1", 20, Now, "Carico", "PackingList", "9", 1, 0)
         Movimento(902, "GT", "GT2", 4, Now, "Carico", "Bolla", "9", 1, 0)
         Assert.True(gm.VerificaGiacenzaCorretta("GT"))
+        ' A client checks the same totals: its movements include those of server origin.
+        Dim file = Path.Combine(Application.StartupPath, "ConfigurationFiles", "Generale.xml")
+        Dim prima = IO.File.ReadAllText(file)
+        Try
+            CFGManager.Modalita = "CLIENT"
+            Assert.True(gm.VerificaGiacenzaCorretta("GT"))
+        Finally
+            IO.File.WriteAllText(file, prima)
+            CFGManager.caricaImpostazioni()
+        End Try
         Movimento(903, "GT", "GT2", 1, Now, "Carico", "Bolla", "9", 1, 0)
         Assert.False(gm.VerificaGiacenzaCorretta("GT"))
         ' The script of the full recompute needs a real SQL Server; its failure reaches the caller.
         Assert.Throws(Of Exception)(Sub() gm.RicalcoloTotaleGiacenze("GT", Now))
+        ' With the server unreachable the verification fails instead of answering.
+        Try
+            Assert.ThrowsAny(Of Exception)(Sub() SQLDatabase.ConnectionString = New SqlClient.SqlConnectionStringBuilder(ConnectionString) With {.DataSource = "127.0.0.1,1", .ConnectTimeout = 1}.ConnectionString)
+            Assert.Throws(Of Exception)(Sub() gm.VerificaGiacenzaCorretta("GT"))
+        Finally
+            SQLDatabase.ConnectionString = ConnectionString
+        End Try
     End Sub
 
     <Fact>

@@ -176,6 +176,15 @@ Namespace fendalia.common
                         cmdAggiorna.Connection = DBx
                         cmdAggiorna.Parameters("@Descrizione").Value = DesVar.Descrizione
                         cmdAggiorna.Parameters("@Sequenza").Value = DesVar.Sequenza
+                        ' -99 gives no sequence, so an existing pair keeps the one it has.
+                        If DesVar.Sequenza = -99 Then
+                            cmdLeggiChiaveCodice.Connection = DBx
+                            cmdLeggiChiaveCodice.Parameters("@Chiave").Value = DesVar.Chiave
+                            cmdLeggiChiaveCodice.Parameters("@Codice").Value = DesVar.Codice
+                            Using RS As DbDataReader = cmdLeggiChiaveCodice.ExecuteReader
+                                If RS.Read Then cmdAggiorna.Parameters("@Sequenza").Value = RS.Item("Sequenza")
+                            End Using
+                        End If
                         ' An update stamps only UserMod and DataMod; UserIns and DataIns are set
                         ' only when the row is inserted.
                         cmdAggiorna.Parameters("@UserMod").Value = CurrentUser.GetInstance.Nome

@@ -39,8 +39,8 @@ Public Class SQLDatabase
     End Property
 
     Shared Function getDefaultOpenConnection() As DbConnection
-        ' Only a missing connection is recreated. An existing one is returned whatever its state.
-        If gConn Is Nothing Then
+        ' A missing connection, or one left closed by a failed open, is recreated.
+        If gConn Is Nothing OrElse gConn.State = ConnectionState.Closed Then
             InitgConn()
         End If
         Return gConn
@@ -49,7 +49,7 @@ Public Class SQLDatabase
 
     Shared Function getNewOpenConnection() As DbConnection
         ' crea una nuova conessione
-        Dim newConn As DbConnection
+        Dim newConn As DbConnection = Nothing
 
         ' The returned connection is already open, and the caller must close it. Any open failure
         ' is rethrown wrapped.
@@ -64,6 +64,7 @@ Public Class SQLDatabase
                 newConn.Open()
             End If
         Catch ex As Exception
+            If newConn IsNot Nothing Then newConn.Dispose()
             Throw New Exception("Fallita la creazione della nuova connessione.", ex)
         End Try
 
