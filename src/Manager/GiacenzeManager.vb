@@ -539,27 +539,17 @@ Namespace Manager
             Dim ServerConnection As Microsoft.SqlServer.Management.Common.ServerConnection
             Dim Strquery As String
             Try
-                If CFGManager.Modalita = "SERVER" Then
-                    ' Articles present in only one of Giacenza or Movimento are not compared,
-                    ' because of the inner join. Movements are not limited by date here. For
-                    ' example, fields summing to 12 against movements Quantita * Peso summing to
-                    ' 13 count as one mismatch.
-                    Strquery = "SELECT COUNT(*) AS Num FROM (SELECT IDNegozio, IDArticolo, SUM([PackingList] + [CaricoBolleServer] + [ScaricoBolleServer] " & _
-                                "+ [CaricoScontriniServer] + [ScaricoScontriniServer] + [CaricoBolleClient] + [ScaricoBolleClient] + [CaricoScontriniClient] + [ScaricoScontriniClient] + [CaricoRettifica] + [ScaricoRettifica]) AS GiacTot FROM Giacenza " & _
-                                "WHERE (IDNegozio LIKE '" & Replace(Negozio, "'", "''") & "') GROUP BY IDNegozio, IDArticolo) AS Giac " & _
-                                "INNER JOIN (SELECT IDNegozio, IDArticolo, SUM(Quantita * Peso) AS Tot FROM Movimento " & _
-                                "WHERE (IDNegozio LIKE '" & Replace(Negozio, "'", "''") & "') GROUP BY IDNegozio, IDArticolo) AS TotMov  ON TotMov.IDNegozio = Giac.IDNegozio AND " & _
-                                "TotMov.IDArticolo = Giac.IDArticolo AND TotMov.Tot <> Giac.GiacTot"
-                Else
-                    ' A client's movements include those of server origin, so every field is
-                    ' summed here as well.
-                    Strquery = "SELECT COUNT(*) AS Num FROM (SELECT IDNegozio, IDArticolo, SUM([PackingList] + [CaricoBolleServer] + [ScaricoBolleServer] " & _
-                                "+ [CaricoScontriniServer] + [ScaricoScontriniServer] + [CaricoBolleClient] + [ScaricoBolleClient] + [CaricoScontriniClient] + [ScaricoScontriniClient] + [CaricoRettifica] + [ScaricoRettifica]) AS GiacTot FROM Giacenza " & _
-                                "WHERE (IDNegozio LIKE '" & Replace(Negozio, "'", "''") & "') GROUP BY IDNegozio, IDArticolo) AS Giac " & _
-                                "INNER JOIN (SELECT IDNegozio, IDArticolo, SUM(Quantita * Peso) AS Tot FROM Movimento " & _
-                                "WHERE (IDNegozio LIKE '" & Replace(Negozio, "'", "''") & "') GROUP BY IDNegozio, IDArticolo) AS TotMov  ON TotMov.IDNegozio = Giac.IDNegozio AND " & _
-                                "TotMov.IDArticolo = Giac.IDArticolo AND TotMov.Tot <> Giac.GiacTot"
-                End If
+                ' Articles present in only one of Giacenza or Movimento are not compared, because
+                ' of the inner join. Movements are not limited by date here. For example, fields
+                ' summing to 12 against movements Quantita * Peso summing to 13 count as one
+                ' mismatch. Server and client check the same totals: a client's movements include
+                ' those of server origin.
+                Strquery = "SELECT COUNT(*) AS Num FROM (SELECT IDNegozio, IDArticolo, SUM([PackingList] + [CaricoBolleServer] + [ScaricoBolleServer] " & _
+                            "+ [CaricoScontriniServer] + [ScaricoScontriniServer] + [CaricoBolleClient] + [ScaricoBolleClient] + [CaricoScontriniClient] + [ScaricoScontriniClient] + [CaricoRettifica] + [ScaricoRettifica]) AS GiacTot FROM Giacenza " & _
+                            "WHERE (IDNegozio LIKE '" & Replace(Negozio, "'", "''") & "') GROUP BY IDNegozio, IDArticolo) AS Giac " & _
+                            "INNER JOIN (SELECT IDNegozio, IDArticolo, SUM(Quantita * Peso) AS Tot FROM Movimento " & _
+                            "WHERE (IDNegozio LIKE '" & Replace(Negozio, "'", "''") & "') GROUP BY IDNegozio, IDArticolo) AS TotMov  ON TotMov.IDNegozio = Giac.IDNegozio AND " & _
+                            "TotMov.IDArticolo = Giac.IDArticolo AND TotMov.Tot <> Giac.GiacTot"
 
                 ServerConnection = New Microsoft.SqlServer.Management.Common.ServerConnection(SQLDatabase.getDefaultOpenConnection)
 
