@@ -64,23 +64,23 @@ Module Module1
                         syncmng.ExportaMicroStrategy(l_Neg, l_Neg.SyncBen, DataAttuale, xmldoc)
                         ' The name is prefix + store code + _yyyyMMdd_HHmmss.xml, taken from the
                         ' save time rather than the cutoff.
-                        fullpath = Manager.CFGManager.SyncBenFTPPrefisso + l_Neg.k + "_" + Format(Now, "yyyyMMdd_HHmmss") + ".xml"
+                        fullpath = Manager.CFGManager.SyncBenFTPPrefisso + l_Neg.IDNegozio + "_" + Format(Now, "yyyyMMdd_HHmmss") + ".xml"
                         fullpath = IO.Path.Combine(path, fullpath)
                         xmldoc.Save(fullpath)
                         listaCodNeg.Add(fullpath)
                         ' Only stores whose file was saved get their sync date updated later.
-                        l_codNegConEsito.Add(l_Neg.k)
+                        l_codNegConEsito.Add(l_Neg.IDNegozio)
                     Catch ex As Exception
                         Try
                             If listaCodNeg.Contains(fullpath) Then
                                 listaCodNeg.Remove(fullpath)
                             End If
                         Catch ex1 As Exception
-                            MyLog.SystemError("ExportMicro", "Errore nella rimozione del file/negozio dalla sincronizzazione con MicroStategy per il negozio " + l_Neg.k + ": " + ex1.Message + If(ex1.InnerException Is Nothing, "", " (" + ex1.InnerException.Message + ")"), ex1)
+                            MyLog.SystemError("ExportMicro", "Errore nella rimozione del file/negozio dalla sincronizzazione con MicroStategy per il negozio " + l_Neg.IDNegozio + ": " + ex1.Message + If(ex1.InnerException Is Nothing, "", " (" + ex1.InnerException.Message + ")"), ex1)
                         End Try
                         esito = False
-                        MyLog.UserError("ExportMicro", "Errore nell'esportazione MicroStategy per il negozio " + l_Neg.k + ": " + ex.Message + If(ex.InnerException Is Nothing, "", " (" + ex.InnerException.Message + ")"), ex)
-                        MyLog.SystemError("ExportMicro", "Errore nell'esportazione MicroStategy per il negozio " + l_Neg.k + ": " + ex.Message + If(ex.InnerException Is Nothing, "", " (" + ex.InnerException.Message + ")"), ex)
+                        MyLog.UserError("ExportMicro", "Errore nell'esportazione MicroStategy per il negozio " + l_Neg.IDNegozio + ": " + ex.Message + If(ex.InnerException Is Nothing, "", " (" + ex.InnerException.Message + ")"), ex)
+                        MyLog.SystemError("ExportMicro", "Errore nell'esportazione MicroStategy per il negozio " + l_Neg.IDNegozio + ": " + ex.Message + If(ex.InnerException Is Nothing, "", " (" + ex.InnerException.Message + ")"), ex)
                     End Try
                     contaNeg = contaNeg + 1
                 Next

@@ -916,7 +916,7 @@ Public Class FilesManager
 
                 Dim currFile As String
 
-                ftp = New ExportSELLOUT.fendalia.common.FTPclient(Me.mFilesFtpPath, Negozio.k, Negozio.FTPPassword)
+                ftp = New ExportSELLOUT.fendalia.common.FTPclient(Me.mFilesFtpPath, Negozio.IDNegozio, Negozio.FTPPassword)
 
                 If chiamante = FilesManager.TipoChiamante.Server Then
                     dirCurr = "/OUT/"
@@ -967,7 +967,7 @@ Public Class FilesManager
                 'creo il file Zip 
                 Me.creaZipFile(nomeFileIN & "IN_Negozi\" & nomeFileZip, LSTfiles)
 
-                ftp = New ExportSELLOUT.fendalia.common.FTPclient(Me.mFilesFtpPath, Negozio.k, Negozio.FTPPassword)
+                ftp = New ExportSELLOUT.fendalia.common.FTPclient(Me.mFilesFtpPath, Negozio.IDNegozio, Negozio.FTPPassword)
 
                 If chiamante = FilesManager.TipoChiamante.Server Then
                     dirCurr = "/IN/"
@@ -1034,7 +1034,7 @@ Public Class FilesManager
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function getFTPFiles(ByVal Negozio As NegoziManager.Negozio, ByVal chiamante As FilesManager.TipoChiamante) As List(Of String)
-        ' Wipes the local IN_Negozi\<Negozio.k> folder, downloads every file in the caller's read
+        ' Wipes the local IN_Negozi\<Negozio.IDNegozio> folder, downloads every file in the caller's read
         ' folder, unpacks zips flat into that local folder and returns the paths. It returns
         ' Nothing, not an empty list, at the first failed download. Files fetched before that stay
         ' on disk, and the scope is not completed.
@@ -1050,12 +1050,12 @@ Public Class FilesManager
                 ' Progress uses a fixed scale of 1 to 6. Steps 3 to 5 repeat for every downloaded
                 ' file.
                 RaiseEvent OperazioneInCorso(1, 6)
-                ftp = New ExportSELLOUT.fendalia.common.FTPclient(Me.mFilesFtpPath, Negozio.k, Negozio.FTPPassword)
-                If IO.Directory.Exists(Me.mFilesDstPath & IN_NegoziNameFolder & "\" & Negozio.k) Then
-                    IO.Directory.Delete(Me.mFilesDstPath & IN_NegoziNameFolder & "\" & Negozio.k, True)
+                ftp = New ExportSELLOUT.fendalia.common.FTPclient(Me.mFilesFtpPath, Negozio.IDNegozio, Negozio.FTPPassword)
+                If IO.Directory.Exists(Me.mFilesDstPath & IN_NegoziNameFolder & "\" & Negozio.IDNegozio) Then
+                    IO.Directory.Delete(Me.mFilesDstPath & IN_NegoziNameFolder & "\" & Negozio.IDNegozio, True)
                     Threading.Thread.Sleep(50)
                 End If
-                IO.Directory.CreateDirectory(Me.mFilesDstPath & IN_NegoziNameFolder & "\" & Negozio.k)
+                IO.Directory.CreateDirectory(Me.mFilesDstPath & IN_NegoziNameFolder & "\" & Negozio.IDNegozio)
                 Threading.Thread.Sleep(50)
                 Me.controllaCartelleBase()
 
@@ -1070,13 +1070,13 @@ Public Class FilesManager
                 MyFolders = MyDir.GetFiles("")
 
                 For Each MyFile As ExportSELLOUT.fendalia.common.FTPfileInfo In MyFolders
-                    If Not ftp.Download(MyFile.FullName, Me.mFilesDstPath & "IN_Negozi\" & Negozio.k & "\" & System.IO.Path.GetFileName(MyFile.Filename), True) Then
+                    If Not ftp.Download(MyFile.FullName, Me.mFilesDstPath & "IN_Negozi\" & Negozio.IDNegozio & "\" & System.IO.Path.GetFileName(MyFile.Filename), True) Then
                         Return Nothing
                     End If
                     RaiseEvent OperazioneInCorso(3, 6)
 
                     'ora il file è stato ricevuto, e lo estraggo se zippato
-                    Dim MyGile As String = Me.mFilesDstPath & "IN_Negozi\" & Negozio.k & "\" & System.IO.Path.GetFileName(MyFile.Filename)
+                    Dim MyGile As String = Me.mFilesDstPath & "IN_Negozi\" & Negozio.IDNegozio & "\" & System.IO.Path.GetFileName(MyFile.Filename)
                     If System.IO.Path.GetExtension(MyGile).ToLower = ".zip" Then
                         'decomprimo il file in una cartella di TMP
                         Dim zzz As String = System.IO.Path.GetTempPath
@@ -1099,9 +1099,9 @@ Public Class FilesManager
                             ' Copy without overwrite: a name already in the store folder, such as
                             ' the same file inside two downloaded zips, makes Copy throw and
                             ' aborts the whole receive.
-                            System.IO.File.Copy(tmpFiles.FullName, Me.mFilesDstPath & "IN_Negozi\" & Negozio.k & "\" & IO.Path.GetFileNameWithoutExtension(tmpFiles.Name) & IO.Path.GetExtension(tmpFiles.Name))
+                            System.IO.File.Copy(tmpFiles.FullName, Me.mFilesDstPath & "IN_Negozi\" & Negozio.IDNegozio & "\" & IO.Path.GetFileNameWithoutExtension(tmpFiles.Name) & IO.Path.GetExtension(tmpFiles.Name))
                             Threading.Thread.Sleep(50)
-                            lstFiles.Add(Me.mFilesDstPath & "IN_Negozi\" & Negozio.k & "\" & IO.Path.GetFileNameWithoutExtension(tmpFiles.Name) & IO.Path.GetExtension(tmpFiles.Name))
+                            lstFiles.Add(Me.mFilesDstPath & "IN_Negozi\" & Negozio.IDNegozio & "\" & IO.Path.GetFileNameWithoutExtension(tmpFiles.Name) & IO.Path.GetExtension(tmpFiles.Name))
                             Try
                                 System.IO.File.Delete(tmpFiles.FullName)
                                 Threading.Thread.Sleep(50)
@@ -1299,7 +1299,7 @@ Public Class FilesManager
 
                 lstFiles = New List(Of String)
 
-                ftp = New ExportSELLOUT.fendalia.common.FTPclient(Me.mFilesFtpPath, negozio.k, negozio.FTPPassword)
+                ftp = New ExportSELLOUT.fendalia.common.FTPclient(Me.mFilesFtpPath, negozio.IDNegozio, negozio.FTPPassword)
                 'svuoto la directory
                 Dim tmpIN As String = System.IO.Path.GetTempPath & IN_NegoziNameFolder
                 If System.IO.Directory.Exists(tmpIN) Then IO.Directory.Delete(tmpIN, True)
@@ -1357,47 +1357,47 @@ Public Class FilesManager
             tmpData.Clear()
             Select Case tipo
                 Case TipoDataTable.MarchiNegozio
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\MarchiNegozio.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\MarchiNegozio.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.Articoli
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Articoli.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Articoli.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.BarCode
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\BarCode.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\BarCode.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.DesVar
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\DesVar.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\DesVar.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.Giacenze
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Giacenze.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Giacenze.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.Negozi
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Negozi.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Negozi.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.OperatoriNegozio
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Operatori.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Operatori.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.StagioniNegozio
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Stagioni.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Stagioni.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.PossessoriNegozi
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\PossessoriNegozi.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\PossessoriNegozi.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.Scontrini
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Scontrini.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Scontrini.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.ScontriniPromo
-                    If IO.File.Exists(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\ScontriniPromo.xml") Then
-                        tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\ScontriniPromo.xml", XmlReadMode.ReadSchema)
+                    If IO.File.Exists(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\ScontriniPromo.xml") Then
+                        tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\ScontriniPromo.xml", XmlReadMode.ReadSchema)
                     End If
                 Case TipoDataTable.Tirella
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Tirella.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Tirella.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.Trasferimenti
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Trasferimenti.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Trasferimenti.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.Options
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Options.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Options.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.Spezzato
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Spezzato.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Spezzato.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.MovimentiInventario
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\MovInv.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\MovInv.xml", XmlReadMode.ReadSchema)
                 Case TipoDataTable.Fatture, TipoDataTable.FattureT
-                    If IO.File.Exists(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Fatture.xml") Then
-                        tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Fatture.xml", XmlReadMode.ReadSchema)
+                    If IO.File.Exists(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Fatture.xml") Then
+                        tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Fatture.xml", XmlReadMode.ReadSchema)
                     Else
-                        MyLog.SystemWarnig("FilesManager", "File delle Fatture non presente per il negozio " & Negozio.k, Nothing)
+                        MyLog.SystemWarnig("FilesManager", "File delle Fatture non presente per il negozio " & Negozio.IDNegozio, Nothing)
                     End If
                 Case TipoDataTable.Iva
-                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Iva.xml", XmlReadMode.ReadSchema)
+                    tmpData.ReadXml(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Iva.xml", XmlReadMode.ReadSchema)
             End Select
 
             If tmpData.Tables.Count > 0 Then
@@ -1418,26 +1418,26 @@ Public Class FilesManager
         ' that does fail, for example on a locked file, skips all later ones and is logged.
         ' Failures on ScontriniPromo are ignored without logging.
         Try
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\MarchiNegozio.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Articoli.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\BarCode.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\DesVar.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Giacenze.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Negozi.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Operatori.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Stagioni.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\PossessoriNegozi.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Scontrini.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Tirella.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Trasferimenti.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Spezzato.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Options.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\MovInv.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Iva.xml")
-            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\Fatture.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\MarchiNegozio.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Articoli.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\BarCode.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\DesVar.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Giacenze.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Negozi.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Operatori.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Stagioni.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\PossessoriNegozi.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Scontrini.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Tirella.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Trasferimenti.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Spezzato.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Options.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\MovInv.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Iva.xml")
+            IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\Fatture.xml")
 
             Try
-                IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.k & "\ScontriniPromo.xml")
+                IO.File.Delete(Me.mFilesDstPath & "\IN_Negozi\" & Negozio.IDNegozio & "\ScontriniPromo.xml")
             Catch ex As Exception
 
             End Try

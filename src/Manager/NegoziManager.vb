@@ -12,7 +12,7 @@ Namespace Manager
         ''' Nothing while the column is NULL: SyncBen Nothing means the shop was never synced.
         ''' </summary>
         Public Class Negozio
-            Public k As String
+            Public IDNegozio As String
             Public disabilitato As Boolean
             Public DataStartUP As Nullable(Of Date)
             Public SyncBen As Nullable(Of Date)
@@ -73,7 +73,7 @@ Namespace Manager
                     Using RS As DbDataReader = cmdLeggi.ExecuteReader
                         If Not RS.Read Then Return Nothing
                         Dim neg As New Negozio
-                        neg.k = RS.Item("IDNegozio")
+                        neg.IDNegozio = RS.Item("IDNegozio")
                         neg.disabilitato = RS.Item("Disabilitato") IsNot DBNull.Value AndAlso CBool(RS.Item("Disabilitato"))
                         If RS.Item("DataStartUP") IsNot DBNull.Value Then neg.DataStartUP = RS.Item("DataStartUP")
                         If RS.Item("SyncBen") IsNot DBNull.Value Then neg.SyncBen = RS.Item("SyncBen")
@@ -97,13 +97,13 @@ Namespace Manager
                         cmdImpostaSyncBen.Parameters("@SyncBen").Value = DataSync
                         cmdImpostaSyncBen.Parameters("@UserMod").Value = CurrentUser.GetInstance.Nome
                         cmdImpostaSyncBen.Parameters("@DataMod").Value = Now
-                        cmdImpostaSyncBen.Parameters("@IDNegozio").Value = Negozio.k
+                        cmdImpostaSyncBen.Parameters("@IDNegozio").Value = Negozio.IDNegozio
                         cmdImpostaSyncBen.ExecuteNonQuery()
                     End Using
                     scope.Complete()
                     Negozio.SyncBen = DataSync
                 Catch ex As Exception
-                    Throw New Exception("Errore nell'impostazione della data di sincronizzazione del negozio " & Negozio.k & ".", ex)
+                    Throw New Exception("Errore nell'impostazione della data di sincronizzazione del negozio " & Negozio.IDNegozio & ".", ex)
                 End Try
             End Using
         End Sub

@@ -17,14 +17,14 @@ Namespace Manager
             Using dc As New exportXMLDataContext(SQLDatabase.ConnectionString)
                 Dim root As XmlElement = xmldoc.CreateElement("SELLOUT")
                 xmldoc.AppendChild(root)
-                root.SetAttribute("Negozio", negozio.k)
+                root.SetAttribute("Negozio", negozio.IDNegozio)
                 If daData.HasValue Then root.SetAttribute("DaData", Formatta(daData.Value))
                 root.SetAttribute("AData", Formatta(aData))
 
-                AggiungiSezione(root, "Vendite", dc.getSalesSyncBen(negozio.k, daData, aData).ToList)
-                AggiungiSezione(root, "Giacenze", dc.getStockSyncBen(negozio.k, daData, aData, 1).ToList)
+                AggiungiSezione(root, "Vendite", dc.getSalesSyncBen(negozio.IDNegozio, daData, aData).ToList)
+                AggiungiSezione(root, "Giacenze", dc.getStockSyncBen(negozio.IDNegozio, daData, aData, 1).ToList)
                 If Not daData.HasValue Then
-                    AggiungiSezione(root, "StartUP", dc.getStartUP.Where(Function(r) r.IDNegozio = negozio.k).ToList)
+                    AggiungiSezione(root, "StartUP", dc.getStartUP.Where(Function(r) r.IDNegozio = negozio.IDNegozio).ToList)
                 End If
             End Using
         End Sub

@@ -7,7 +7,7 @@ Imports ICSharpCode.SharpZipLib.Zip
 Public Class FilesTests
 
     Private ReadOnly mSorgente As String = Path.Combine(Path.GetTempPath, "FilesTests_" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly mNegozio As New NegoziManager.Negozio With {.k = "NEG01", .FTPPassword = "segreta"}
+    Private ReadOnly mNegozio As New NegoziManager.Negozio With {.IDNegozio = "NEG01", .FTPPassword = "segreta"}
 
     Public Sub New()
         Directory.CreateDirectory(mSorgente)
