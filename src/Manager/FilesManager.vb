@@ -191,9 +191,9 @@ Public Class FilesManager
         Dim Ant As Boolean = False
         Dim Per As Boolean = False
 
-        Dim FileDest As String
+        Dim DestAI As String
         Dim PathPL As String
-        Dim FolderDest As String
+        Dim DestPE As String
         Dim InvDest As String
 
         Try
@@ -207,49 +207,49 @@ Public Class FilesManager
                 'aggiunto per uniformare gli anni nell'importazione delle pl.
                 If CInt(Anno) < 100 Then Anno = 2000 + CInt(Anno)
 
-                FileDest = PathPL & "\" & Anno & "\AI\"
-                FolderDest = PathPL & "\" & Anno & "\PE\"
+                DestAI = PathPL & "\" & Anno & "\AI\"
+                DestPE = PathPL & "\" & Anno & "\PE\"
                 InvDest = PathPL & "\" & Anno & "\"
 
                 If Ant Then
-                    If Not System.IO.Directory.Exists(FileDest) Then System.IO.Directory.CreateDirectory(FileDest)
+                    If Not System.IO.Directory.Exists(DestAI) Then System.IO.Directory.CreateDirectory(DestAI)
                     System.Threading.Thread.Sleep(50)
 
-                    If System.IO.File.Exists(FileDest & System.IO.Path.GetFileName(NomeFilePLB)) Then
-                        System.IO.File.Delete(FileDest & System.IO.Path.GetFileName(NomeFilePLB))
+                    If System.IO.File.Exists(DestAI & System.IO.Path.GetFileName(NomeFilePLB)) Then
+                        System.IO.File.Delete(DestAI & System.IO.Path.GetFileName(NomeFilePLB))
                         System.Threading.Thread.Sleep(50)
                     End If
-                    System.IO.File.Copy(NomeFilePLB, FileDest & System.IO.Path.GetFileName(NomeFilePLB))
+                    System.IO.File.Copy(NomeFilePLB, DestAI & System.IO.Path.GetFileName(NomeFilePLB))
                     System.Threading.Thread.Sleep(50)
 
                     ' The companion file is optional; an empty or blank name skips it.
                     If NomeFileLSB.Trim <> "" Then
-                        If System.IO.File.Exists(FileDest & System.IO.Path.GetFileName(NomeFileLSB)) Then
-                            System.IO.File.Delete(FileDest & System.IO.Path.GetFileName(NomeFileLSB))
+                        If System.IO.File.Exists(DestAI & System.IO.Path.GetFileName(NomeFileLSB)) Then
+                            System.IO.File.Delete(DestAI & System.IO.Path.GetFileName(NomeFileLSB))
                             System.Threading.Thread.Sleep(50)
                         End If
-                        System.IO.File.Copy(NomeFileLSB, FileDest & System.IO.Path.GetFileName(NomeFileLSB))
+                        System.IO.File.Copy(NomeFileLSB, DestAI & System.IO.Path.GetFileName(NomeFileLSB))
                         System.Threading.Thread.Sleep(50)
                     End If
                 End If
 
                 If Per Then
-                    If Not System.IO.Directory.Exists(FolderDest) Then System.IO.Directory.CreateDirectory(FolderDest)
+                    If Not System.IO.Directory.Exists(DestPE) Then System.IO.Directory.CreateDirectory(DestPE)
                     System.Threading.Thread.Sleep(50)
 
-                    If System.IO.File.Exists(FolderDest & System.IO.Path.GetFileName(NomeFilePLB)) Then
-                        System.IO.File.Delete(FolderDest & System.IO.Path.GetFileName(NomeFilePLB))
+                    If System.IO.File.Exists(DestPE & System.IO.Path.GetFileName(NomeFilePLB)) Then
+                        System.IO.File.Delete(DestPE & System.IO.Path.GetFileName(NomeFilePLB))
                         System.Threading.Thread.Sleep(50)
                     End If
-                    System.IO.File.Copy(NomeFilePLB, FolderDest & System.IO.Path.GetFileName(NomeFilePLB))
+                    System.IO.File.Copy(NomeFilePLB, DestPE & System.IO.Path.GetFileName(NomeFilePLB))
                     System.Threading.Thread.Sleep(50)
 
                     If NomeFileLSB.Trim <> "" Then
-                        If System.IO.File.Exists(FolderDest & System.IO.Path.GetFileName(NomeFileLSB)) Then
-                            System.IO.File.Delete(FolderDest & System.IO.Path.GetFileName(NomeFileLSB))
+                        If System.IO.File.Exists(DestPE & System.IO.Path.GetFileName(NomeFileLSB)) Then
+                            System.IO.File.Delete(DestPE & System.IO.Path.GetFileName(NomeFileLSB))
                             System.Threading.Thread.Sleep(50)
                         End If
-                        System.IO.File.Copy(NomeFileLSB, FolderDest & System.IO.Path.GetFileName(NomeFileLSB))
+                        System.IO.File.Copy(NomeFileLSB, DestPE & System.IO.Path.GetFileName(NomeFileLSB))
                         System.Threading.Thread.Sleep(50)
                     End If
                 End If
@@ -299,9 +299,9 @@ Public Class FilesManager
         Dim Ant As Boolean = False
         Dim Per As Boolean = False
 
-        Dim FileDest As String
+        Dim DestAI As String
         Dim PathOR As String
-        Dim FolderDest As String
+        Dim DestPE As String
         Dim Anno As String
 
         Try
@@ -313,30 +313,30 @@ Public Class FilesManager
                 'aggiunto per uniformare gli anni nell'importazione delle pl.
                 If CInt(Anno) < 100 Then Anno = 2000 + CInt(Anno)
 
-                FileDest = PathOR & "\" & Anno & "\AI\"
-                FolderDest = PathOR & "\" & Anno & "\PE\"
+                DestAI = PathOR & "\" & Anno & "\AI\"
+                DestPE = PathOR & "\" & Anno & "\PE\"
 
                 If Ant Then
-                    If Not System.IO.Directory.Exists(FileDest) Then System.IO.Directory.CreateDirectory(FileDest)
+                    If Not System.IO.Directory.Exists(DestAI) Then System.IO.Directory.CreateDirectory(DestAI)
                     System.Threading.Thread.Sleep(50)
 
-                    If System.IO.File.Exists(FileDest & System.IO.Path.GetFileName(NomeFile)) Then
-                        System.IO.File.Delete(FileDest & System.IO.Path.GetFileName(NomeFile))
+                    If System.IO.File.Exists(DestAI & System.IO.Path.GetFileName(NomeFile)) Then
+                        System.IO.File.Delete(DestAI & System.IO.Path.GetFileName(NomeFile))
                         System.Threading.Thread.Sleep(50)
                     End If
-                    System.IO.File.Copy(NomeFile, FileDest & System.IO.Path.GetFileName(NomeFile))
+                    System.IO.File.Copy(NomeFile, DestAI & System.IO.Path.GetFileName(NomeFile))
                     System.Threading.Thread.Sleep(50)
                 End If
 
                 If Per Then
-                    If Not System.IO.Directory.Exists(FolderDest) Then System.IO.Directory.CreateDirectory(FolderDest)
+                    If Not System.IO.Directory.Exists(DestPE) Then System.IO.Directory.CreateDirectory(DestPE)
                     System.Threading.Thread.Sleep(50)
 
-                    If System.IO.File.Exists(FolderDest & System.IO.Path.GetFileName(NomeFile)) Then
-                        System.IO.File.Delete(FolderDest & System.IO.Path.GetFileName(NomeFile))
+                    If System.IO.File.Exists(DestPE & System.IO.Path.GetFileName(NomeFile)) Then
+                        System.IO.File.Delete(DestPE & System.IO.Path.GetFileName(NomeFile))
                         System.Threading.Thread.Sleep(50)
                     End If
-                    System.IO.File.Copy(NomeFile, FolderDest & System.IO.Path.GetFileName(NomeFile))
+                    System.IO.File.Copy(NomeFile, DestPE & System.IO.Path.GetFileName(NomeFile))
                     System.Threading.Thread.Sleep(50)
                 End If
             Next
@@ -404,11 +404,9 @@ Public Class FilesManager
                 Dim file As IO.FileInfo
                 Dim lstStr As List(Of String)
                 Dim destStr As String, destPath As String
-                Dim MyFolder As IO.DirectoryInfo
                 Dim srcFolder As String
                 Dim srcFiles As IO.FileInfo()
                 Dim singleFile As IO.FileInfo
-                Dim tmpGuid As Guid
 
                 Try
                     lstStr = New List(Of String)
@@ -424,18 +422,18 @@ Public Class FilesManager
                     
                     Select Case Tipo
                         Case FilesManager.TipoFile.Negozio
-                            destStr = Me.NegoziNameFolder
+                            destStr = NegoziNameFolder
                         Case FilesManager.TipoFile.Ordine
-                            destStr = Me.OrdiniNameFolder
+                            destStr = OrdiniNameFolder
                         Case FilesManager.TipoFile.PackingList
-                            destStr = Me.PackingListNameFolder
+                            destStr = PackingListNameFolder
                         Case FilesManager.TipoFile.Tabella
-                            destStr = Me.TabelleNameFolder
+                            destStr = TabelleNameFolder
                     End Select
                     If System.IO.Path.GetExtension(file.Name).ToLower = ".zip" Then
                         '========================================================================
                         '================  PACKING LlST FILES   =================================
-                        destPath = Me.mFilesTmpPath & Me.tmpName & tmpGuid.NewGuid.ToString
+                        destPath = Me.mFilesTmpPath & tmpName & Guid.NewGuid.ToString
                         If IO.Directory.Exists(destPath) Then IO.Directory.Delete(destPath, True)
                         IO.Directory.CreateDirectory(destPath)
                         Threading.Thread.Sleep(50)
@@ -444,7 +442,7 @@ Public Class FilesManager
                         estraiZIPfile(file.FullName, destPath)
 
                         lstFileAppoggio = New IO.DirectoryInfo(destPath)
-                        srcFolder = Me.mFilesTmpPath & Me.tmpName & tmpGuid.NewGuid.ToString
+                        srcFolder = Me.mFilesTmpPath & tmpName & Guid.NewGuid.ToString
                         lstFileDest = New IO.DirectoryInfo(srcFolder)
                         ' Repeats until no .zip is left anywhere under destPath, which unpacks
                         ' zips nested at any depth, one level per pass. Each inner zip is
@@ -559,7 +557,6 @@ Public Class FilesManager
 
                     RaiseEvent OperazioneCompletata()
 
-                    MyFolder = Nothing
                     file = Nothing
                     Scope.Complete()
                     Return lstStr
@@ -596,14 +593,13 @@ Public Class FilesManager
             Try
                 Dim tmpDst As System.IO.FileInfo(), tmpDst1 As System.IO.FileInfo()
                 Dim dstName As String, contTotale As Integer
-                Dim Sorgente As IO.DirectoryInfo, File As IO.FileInfo
+                Dim Sorgente As IO.DirectoryInfo
                 Dim lstStr As List(Of String)
                 Dim destStr As String, destPath As String
                 Dim srcFolder As String
                 Dim srcLstFiles As IO.FileInfo()
                 Dim lstFileAppoggio As IO.DirectoryInfo, lstFileDest As IO.DirectoryInfo
                 Dim singleFile As IO.FileInfo
-                Dim tmpGuid As Guid
 
                 Try
                     lstStr = New List(Of String)
@@ -616,13 +612,13 @@ Public Class FilesManager
                     destStr = ""
                     Select Case Tipo
                         Case FilesManager.TipoFile.Negozio
-                            destStr = Me.NegoziNameFolder
+                            destStr = NegoziNameFolder
                         Case FilesManager.TipoFile.Ordine
-                            destStr = Me.OrdiniNameFolder
+                            destStr = OrdiniNameFolder
                         Case FilesManager.TipoFile.PackingList
-                            destStr = Me.PackingListNameFolder
+                            destStr = PackingListNameFolder
                         Case FilesManager.TipoFile.Tabella
-                            destStr = Me.TabelleNameFolder
+                            destStr = TabelleNameFolder
                     End Select
                     ' Seeds the result with files filed by earlier runs. The Contains check in
                     ' spostaFile keeps a new copy from being listed twice.
@@ -641,7 +637,7 @@ Public Class FilesManager
                         If System.IO.Path.GetExtension(MyFile.Name).ToLower = ".zip" Then
                             '========================================================================
                             '================  PACKING LlST FILES   =================================
-                            destPath = Me.mFilesTmpPath & Me.tmpName & tmpGuid.NewGuid.ToString
+                            destPath = Me.mFilesTmpPath & tmpName & Guid.NewGuid.ToString
                             If IO.Directory.Exists(destPath) Then
                                 IO.Directory.Delete(destPath, True)
                                 Threading.Thread.Sleep(50)
@@ -653,7 +649,7 @@ Public Class FilesManager
                             estraiZIPfile(MyFile.FullName, destPath)
 
                             lstFileAppoggio = New IO.DirectoryInfo(destPath)
-                            srcFolder = Me.mFilesTmpPath & Me.tmpName & tmpGuid.NewGuid.ToString
+                            srcFolder = Me.mFilesTmpPath & tmpName & Guid.NewGuid.ToString
                             lstFileDest = New IO.DirectoryInfo(srcFolder)
                             Do While lstFileAppoggio.GetFiles("*.zip", IO.SearchOption.AllDirectories).Length > 0
                                 tmpDst1 = lstFileAppoggio.GetFiles("*.zip", IO.SearchOption.AllDirectories)
@@ -720,7 +716,6 @@ Public Class FilesManager
 
                     Sorgente = Nothing
                     tmpDst = Nothing
-                    File = Nothing
 
                     Scope.Complete()
                     Return lstStr
@@ -748,19 +743,19 @@ Public Class FilesManager
         ' from where it is, whether it was copied or not; an unrecognized file is left alone.
         ' Orders match StartsWith here, while valutaSeSpostareIlFile requires the exact name, so
         ' getFiles accepts Ordini_x.xml and getFile does not.
-        Dim x As TipoFile
+        Dim TipoRilevato As TipoFile
         Dim verif As Boolean = True
         Dim dststr As String, dstName As String
         Try
             'learn the type of file
             If System.IO.Path.GetFileNameWithoutExtension(NomeFile).ToLower = "negozi" Then
-                x = FilesManager.TipoFile.Negozio
+                TipoRilevato = FilesManager.TipoFile.Negozio
             ElseIf System.IO.Path.GetFileNameWithoutExtension(NomeFile).ToLower.StartsWith("ordini") Then
-                x = FilesManager.TipoFile.Ordine
+                TipoRilevato = FilesManager.TipoFile.Ordine
             ElseIf System.IO.Path.GetFileNameWithoutExtension(NomeFile).ToLower.StartsWith("pl") Or System.IO.Path.GetFileNameWithoutExtension(NomeFile).ToLower.StartsWith("ls") Then
-                x = FilesManager.TipoFile.PackingList
+                TipoRilevato = FilesManager.TipoFile.PackingList
             ElseIf System.IO.Path.GetFileNameWithoutExtension(NomeFile).ToLower = "tabelle" Then
-                x = FilesManager.TipoFile.Tabella
+                TipoRilevato = FilesManager.TipoFile.Tabella
             Else
                 'sto tentando di spostare un file non conforme!!
                 verif = False
@@ -768,22 +763,22 @@ Public Class FilesManager
 
             If verif Then
                 dststr = ""
-                Select Case x
+                Select Case TipoRilevato
                     Case FilesManager.TipoFile.Negozio
-                        dststr = Me.NegoziNameFolder
+                        dststr = NegoziNameFolder
                     Case FilesManager.TipoFile.Ordine
-                        dststr = Me.OrdiniNameFolder
+                        dststr = OrdiniNameFolder
                     Case FilesManager.TipoFile.PackingList
-                        dststr = Me.PackingListNameFolder
+                        dststr = PackingListNameFolder
                     Case FilesManager.TipoFile.Tabella
-                        dststr = Me.TabelleNameFolder
+                        dststr = TabelleNameFolder
                 End Select
 
                 '=================== ================== ===================
                 '=================== sposto il file    ===================
                 '=================== ================== ===================
 
-                If x = FilesManager.TipoFile.PackingList Or x = FilesManager.TipoFile.Tabella Or x = FilesManager.TipoFile.Negozio Then
+                If TipoRilevato = FilesManager.TipoFile.PackingList Or TipoRilevato = FilesManager.TipoFile.Tabella Or TipoRilevato = FilesManager.TipoFile.Negozio Then
                     dstName = ""
                 Else
                     dstName = Now.Year & Format(Now.Month, "0#") & _
@@ -799,7 +794,7 @@ Public Class FilesManager
 
                 ' Only the requested type is copied. Other recognized types still reach the delete
                 ' below and are dropped.
-                If x = TipoDaCaricare Then
+                If TipoRilevato = TipoDaCaricare Then
                     'copio il file (in modo da poter gestire un backup dello stesso) nella cartella di destinazione
                     IO.File.Copy(NomeFile, Me.mFilesDstPath & dststr & "\" & IO.Path.GetFileNameWithoutExtension(NomeFile) & dstName & IO.Path.GetExtension(NomeFile))
                     Threading.Thread.Sleep(50)
@@ -840,7 +835,7 @@ Public Class FilesManager
             Application.DoEvents()
             ' Replace strips the temp path and leaves the bare folder name. GetTempPath ends with
             ' a separator, so no leading backslash remains.
-            If destFolder.Replace(Me.mFilesTmpPath, "").StartsWith(Me.tmpName) Then
+            If destFolder.Replace(Me.mFilesTmpPath, "").StartsWith(tmpName) Then
                 IO.Directory.Delete(destFolder, True)
                 Threading.Thread.Sleep(50)
 
@@ -911,7 +906,6 @@ Public Class FilesManager
             Try
                 Dim RetVal As Boolean = True
 
-                Dim OggiStringa As String = Now.Year & Now.Month & Now.Day & Now.Hour & Now.Minute & Now.Second
                 Dim dirCurr As String
 
                 Dim currFile As String
@@ -955,7 +949,6 @@ Public Class FilesManager
             Try
                 Dim RetVal As Boolean = True
 
-                Dim OggiStringa As String = Now.Year & Now.Month & Now.Day & Now.Hour & Now.Minute & Now.Second
                 Dim nomeFileZip As String, nomeFileIN As String, dirCurr As String
                 nomeFileZip = "DataSync.zip"
                 nomeFileIN = System.IO.Path.GetTempPath
@@ -1006,7 +999,6 @@ Public Class FilesManager
             Try
                 Dim RetVal As Boolean = True
 
-                Dim OggiStringa As String = Now.Year & Now.Month & Now.Day & Now.Hour & Now.Minute & Now.Second
                 Dim currFile As String
 
                 ftp = New ExportSELLOUT.fendalia.common.FTPclient(strSitoFTP, strUserFTP, strPassFTP)
@@ -1041,7 +1033,7 @@ Public Class FilesManager
         Using Scope As System.Transactions.TransactionScope = New System.Transactions.TransactionScope(Transactions.TransactionScopeOption.Required, _
                                                                 ExportSELLOUT.fendalia.common.SQLDatabase.objTO)
             Try
-                Dim MyDir As ExportSELLOUT.fendalia.common.FTPdirectory, MyFolders As ExportSELLOUT.fendalia.common.FTPdirectory
+                Dim MyDir As ExportSELLOUT.fendalia.common.FTPdirectory, MyFiles As ExportSELLOUT.fendalia.common.FTPdirectory
                 Dim dirCurr As String
                 Dim lstFiles As List(Of String)
 
@@ -1067,33 +1059,33 @@ Public Class FilesManager
                 'scarico i files di dirFTP nella cartella di IN_Negozi
                 RaiseEvent OperazioneInCorso(2, 6)
                 MyDir = ftp.ListDirectoryDetail(dirCurr)
-                MyFolders = MyDir.GetFiles("")
+                MyFiles = MyDir.GetFiles("")
 
-                For Each MyFile As ExportSELLOUT.fendalia.common.FTPfileInfo In MyFolders
+                For Each MyFile As ExportSELLOUT.fendalia.common.FTPfileInfo In MyFiles
                     If Not ftp.Download(MyFile.FullName, Me.mFilesDstPath & "IN_Negozi\" & Negozio.IDNegozio & "\" & System.IO.Path.GetFileName(MyFile.Filename), True) Then
                         Return Nothing
                     End If
                     RaiseEvent OperazioneInCorso(3, 6)
 
                     'ora il file è stato ricevuto, e lo estraggo se zippato
-                    Dim MyGile As String = Me.mFilesDstPath & "IN_Negozi\" & Negozio.IDNegozio & "\" & System.IO.Path.GetFileName(MyFile.Filename)
-                    If System.IO.Path.GetExtension(MyGile).ToLower = ".zip" Then
+                    Dim FileScaricato As String = Me.mFilesDstPath & "IN_Negozi\" & Negozio.IDNegozio & "\" & System.IO.Path.GetFileName(MyFile.Filename)
+                    If System.IO.Path.GetExtension(FileScaricato).ToLower = ".zip" Then
                         'decomprimo il file in una cartella di TMP
-                        Dim zzz As String = System.IO.Path.GetTempPath
+                        Dim tmpPath As String = System.IO.Path.GetTempPath
                         ' This temp folder is shared with putFTPFiles and
                         ' possoEseguireEsportazioneRidotta. It is wiped for each zip so the
                         ' previous archive's entries are not copied again.
-                        If IO.Directory.Exists(zzz & IN_NegoziNameFolder) Then IO.Directory.Delete(zzz & IN_NegoziNameFolder, True)
-                        IO.Directory.CreateDirectory(zzz & IN_NegoziNameFolder)
+                        If IO.Directory.Exists(tmpPath & IN_NegoziNameFolder) Then IO.Directory.Delete(tmpPath & IN_NegoziNameFolder, True)
+                        IO.Directory.CreateDirectory(tmpPath & IN_NegoziNameFolder)
                         Threading.Thread.Sleep(50)
 
                         'estraggo il file
-                        estraiZIPfile(MyGile, zzz & IN_NegoziNameFolder)
+                        estraiZIPfile(FileScaricato, tmpPath & IN_NegoziNameFolder)
 
                         RaiseEvent OperazioneInCorso(4, 6)
 
                         'copio il contenuto nella cartella di destinazione
-                        Dim tmpDir As New IO.DirectoryInfo(zzz & IN_NegoziNameFolder)
+                        Dim tmpDir As New IO.DirectoryInfo(tmpPath & IN_NegoziNameFolder)
                         Dim tmpFileArray As System.IO.FileInfo() = tmpDir.GetFiles("*.*", IO.SearchOption.AllDirectories)
                         For Each tmpFiles As IO.FileInfo In tmpFileArray
                             ' Copy without overwrite: a name already in the store folder, such as
@@ -1111,11 +1103,11 @@ Public Class FilesManager
                         RaiseEvent OperazioneInCorso(5, 6)
                         ' The zip is removed after extraction, so only its contents are returned
                         ' and stay on disk.
-                        System.IO.File.Delete(MyGile)
+                        System.IO.File.Delete(FileScaricato)
                         Threading.Thread.Sleep(50)
                     Else
                         'ho degli altri file da gestire come linea prodotti o xml
-                        lstFiles.Add(MyGile)
+                        lstFiles.Add(FileScaricato)
                     End If
                 Next
                 RaiseEvent OperazioneInCorso(6, 6)
@@ -1236,7 +1228,7 @@ Public Class FilesManager
         Using Scope As System.Transactions.TransactionScope = New System.Transactions.TransactionScope(Transactions.TransactionScopeOption.Required, _
                                                                 ExportSELLOUT.fendalia.common.SQLDatabase.objTO)
             Try
-                Dim Z_out As ZipOutputStream = New ZipOutputStream((IO.File.Create(ZipFileName)))
+                Dim Z_out As ZipOutputStream = New ZipOutputStream(IO.File.Create(ZipFileName))
                 Dim Crc As Crc32 = New Crc32()
                 Dim fileStream As System.IO.FileStream
                 Dim File As String
@@ -1292,12 +1284,9 @@ Public Class FilesManager
         Using Scope As System.Transactions.TransactionScope = New System.Transactions.TransactionScope(Transactions.TransactionScopeOption.Required, _
                                                                 ExportSELLOUT.fendalia.common.SQLDatabase.objTO)
             Try
-                Dim MyDir As ExportSELLOUT.fendalia.common.FTPdirectory, MyFolders As ExportSELLOUT.fendalia.common.FTPdirectory
+                Dim MyDir As ExportSELLOUT.fendalia.common.FTPdirectory, MyFiles As ExportSELLOUT.fendalia.common.FTPdirectory
                 Dim dirCurr As String
-                Dim lstFiles As List(Of String)
                 Dim PossoEseguire As Boolean = True
-
-                lstFiles = New List(Of String)
 
                 ftp = New ExportSELLOUT.fendalia.common.FTPclient(Me.mFilesFtpPath, negozio.IDNegozio, negozio.FTPPassword)
                 'svuoto la directory
@@ -1309,20 +1298,20 @@ Public Class FilesManager
                 dirCurr = "/IN/"
                 'lsto le directory
                 MyDir = ftp.ListDirectoryDetail(dirCurr)
-                MyFolders = MyDir.GetFiles("")
+                MyFiles = MyDir.GetFiles("")
 
-                For Each MyFile As ExportSELLOUT.fendalia.common.FTPfileInfo In MyFolders
+                For Each MyFile As ExportSELLOUT.fendalia.common.FTPfileInfo In MyFiles
                     If Not ftp.Download(MyFile.FullName, tmpIN & "\" & System.IO.Path.GetFileName(MyFile.Filename), True) Then Return False
                     'ora il file è stato ricevuto, e lo estraggo se zippato
-                    Dim MyGile As String = tmpIN & "\" & System.IO.Path.GetFileName(MyFile.Filename)
-                    If System.IO.Path.GetExtension(MyGile).ToLower = ".zip" Then
+                    Dim FileScaricato As String = tmpIN & "\" & System.IO.Path.GetFileName(MyFile.Filename)
+                    If System.IO.Path.GetExtension(FileScaricato).ToLower = ".zip" Then
                         'decomprimo il file in una cartella di TMP
                         If IO.Directory.Exists(tmpIN & "\zip") Then IO.Directory.Delete(tmpIN & "\zip", True)
                         IO.Directory.CreateDirectory(tmpIN & "\zip")
                         Threading.Thread.Sleep(50)
 
                         'estraggo il file
-                        estraiZIPfile(MyGile, tmpIN & "\zip")
+                        estraiZIPfile(FileScaricato, tmpIN & "\zip")
 
                         Dim Dir As New System.IO.DirectoryInfo(tmpIN & "\zip")
                         ' The pattern match in GetFiles is case-insensitive on Windows. The check
