@@ -50,10 +50,8 @@ Module Module1
                     frmMsgBox.MostraMessaggio("Non è disponibile nessun negozio per l'esportazione di SELLOUT.", frmMsgBox.tipoFinestra.Ok, frmMsgBox.defaultposition.Si, Nothing)
                     Exit Sub
                 End If
-                Dim contaNeg As Integer = 1
-                Dim maxcont As Integer = listaNegAbilitatiPerStrategy.Count + 1
                 Dim path As String = IO.Path.GetTempPath
-                Threading.Thread.Sleep(CInt(1000 * 0.05))
+                Threading.Thread.Sleep(50)
                 For Each cod As String In listaNegAbilitatiPerStrategy
                     l_Neg = nmng.leggiNegozio(cod)
                     Try
@@ -82,7 +80,6 @@ Module Module1
                         MyLog.UserError("ExportMicro", "Errore nell'esportazione MicroStategy per il negozio " + l_Neg.IDNegozio + ": " + ex.Message + If(ex.InnerException Is Nothing, "", " (" + ex.InnerException.Message + ")"), ex)
                         MyLog.SystemError("ExportMicro", "Errore nell'esportazione MicroStategy per il negozio " + l_Neg.IDNegozio + ": " + ex.Message + If(ex.InnerException Is Nothing, "", " (" + ex.InnerException.Message + ")"), ex)
                     End Try
-                    contaNeg = contaNeg + 1
                 Next
                 If Manager.CFGManager.SyncBenByTool Then '''Se è attiva l'opzione per spostare nella cartella per il tool
                     ' Per-store export failures are reset here, so from now on esito reflects only
